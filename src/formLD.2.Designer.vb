@@ -1,0 +1,51 @@
+Partial Class formLD
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents imgLucidity As System.Windows.Forms.PictureBox
+    Friend WithEvents frmLeft As System.Windows.Forms.GroupBox
+    Friend WithEvents frmCompare As System.Windows.Forms.GroupBox
+    Friend WithEvents imgUndo As System.Windows.Forms.PictureBox
+    Friend WithEvents imgCut As System.Windows.Forms.PictureBox
+    Friend WithEvents imgPaste As System.Windows.Forms.PictureBox
+    Friend WithEvents lstCompare As System.Windows.Forms.ListBox
+    Friend WithEvents imgCopy As System.Windows.Forms.PictureBox
+    Friend WithEvents frmHeader As System.Windows.Forms.GroupBox
+    Friend WithEvents lblCompare As System.Windows.Forms.Label
+    Friend WithEvents lblLogo As System.Windows.Forms.Label
+    Friend WithEvents imgCompare As System.Windows.Forms.PictureBox
+    Friend WithEvents lblGraph As System.Windows.Forms.Label
+    Friend WithEvents imgGraph As System.Windows.Forms.PictureBox
+    Friend WithEvents imgAbout As System.Windows.Forms.PictureBox
+    Friend WithEvents imgSettings As System.Windows.Forms.PictureBox
+    Friend WithEvents lblAbout As System.Windows.Forms.Label
+    Friend WithEvents tskIcon As System.Windows.Forms.NotifyIcon
+    Friend WithEvents frmCycles As System.Windows.Forms.GroupBox
+    Friend WithEvents cmbWake As System.Windows.Forms.ComboBox
+    Friend WithEvents txtRCI As System.Windows.Forms.TextBox
+    Friend WithEvents cmbREM8 As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbREM7 As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbREM6 As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbREM5 As System.Windows.Forms.ComboBox
+    Friend WithEvents lbl3 As System.Windows.Forms.Label
+    Friend WithEvents cmbREM4 As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbREM3 As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbREM2 As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbREM1 As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbSleep As System.Windows.Forms.ComboBox
+    Friend WithEvents txtREM2 As System.Windows.Forms.TextBox
+    Friend WithEvents lbl4 As System.Windows.Forms.Label
+    Friend WithEvents txtREM1 As System.Windows.Forms.TextBox
+    Friend WithEvents txtSleep As System.Windows.Forms.TextBox
+    Friend WithEvents txtDay As System.Windows.Forms.TextBox
+    Friend WithEvents imgCalculate As System.Windows.Forms.PictureBox
+    Friend WithEvents tmrMerlin As System.Windows.Forms.Timer
+    Friend WithEvents cmbMerlin As System.Windows.Forms.ComboBox
+    Friend WithEvents imgMerlin As System.Windows.Forms.PictureBox
+    Friend WithEvents cmbDreamScapes As System.Windows.Forms.ComboBox
+    Friend WithEvents frmSettings As System.Windows.Forms.GroupBox
+    Friend WithEvents txtOpacity As System.Windows.Forms.TextBox
+    Friend WithEvents lbl6 As System.Windows.Forms.Label
+    Friend WithEvents lbl1 As System.Windows.Forms.Label
+    Friend WithEvents lbl2 As System.Windows.Forms.Label
+    Friend WithEvents cmbMerlinDo As System.Windows.Forms.ComboBox
+End Class

@@ -149,10 +149,10 @@ Partial Public Class formLD
                 ' Stage digit n at character 6 goes to SubItems(n + 1), because SubItems(0) is the
                 ' day and SubItems(1) is Sleep, so REM3 lands in column 4. Characters 1-5 give the
                 ' time shown here.
-                lstCycles.Items(lstCycles.Items.Count - 1).SubItems(Val(Mid(Ldata, 6, 1)) + 1).Text = Mid(Ldata, 1, 5)
+                lstCycles.Items(lstCycles.Items.Count - 1).SubItems(CInt(Val(Mid(Ldata, 6, 1))) + 1).Text = Mid(Ldata, 1, 5)
                 ' For REM records the technique text starts at character 10, so a 15-character
                 ' line yields Len - 9 = 6 characters.
-                lstCyclesData.Items(lstCyclesData.Items.Count - 1).SubItems(Val(Mid(Ldata, 6, 1)) + 1).Text = Mid(Ldata, 10, Len(Ldata) - 9)
+                lstCyclesData.Items(lstCyclesData.Items.Count - 1).SubItems(CInt(Val(Mid(Ldata, 6, 1))) + 1).Text = Mid(Ldata, 10, Len(Ldata) - 9)
             End If
             'sleep
             If Mid(Ldata, 6, 1) = "S" Then

@@ -122,6 +122,18 @@ Partial Public Class formLD
     Private Const HTBOTTOM As Short = 15
     Private Const HTBOTTOMLEFT As Short = 16
     Private Const HTBOTTOMRIGHT As Short = 17
+    ' FormHotspot's answers; formLD_MouseDown sends them as the hit-test code.
+    Private Const eOutside As Short = HTNOWHERE
+    Private Const eAll As Short = HTCLIENT
+    Private Const eWidth1 As Short = HTLEFT
+    Private Const eWidth2 As Short = HTRIGHT
+    Private Const eHeight1 As Short = HTTOP
+    Private Const eEdgeTopLeft As Short = HTTOPLEFT
+    Private Const eEdgeTopRight As Short = HTTOPRIGHT
+    Private Const eHeight2 As Short = HTBOTTOM
+    Private Const eEdgeBottomLeft As Short = HTBOTTOMLEFT
+    Private Const eEdgeBottomRight As Short = HTBOTTOMRIGHT
+    Private Const nResize As Short = mBORDER_SIZE
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer

@@ -1,0 +1,1 @@
+"Black","LightSteelBlue","White","SteelBlue","SlateGray","RoyalBlue"

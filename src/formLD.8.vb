@@ -209,15 +209,15 @@ Partial Public Class formLD
             ' CurrDate is cut by position: characters 7-10 become the year folder and 4-5 the
             ' month folder, so "14/03/2021" saves into Dreams\2021\03\. This needs two-digit day
             ' and month in that layout.
-            Me.rtfDreams.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid$(CurrDate, 7, 4) & "\" & Mid$(CurrDate, 4, 2) & "\" & Me.lblDreamTitle.Text, RichTextBoxStreamType.RichText)
+            Me.rtfDreams.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid$(CurrDate, 7, 4) & "\" & Mid$(CurrDate, 4, 2) & "\" & Me.lblDreamTitle.Text, RichTextBoxStreamType.PlainText)
         ElseIf SelDir = "Incubation" Or SelDir = "Meditation" Or SelDir = "Checks" Then
             ' These three Lucid subsections share one folder layout, with SelDir as the folder
             ' name.
-            Me.rtfDreams.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\Lucid\" + SelDir & "\" & Me.lblDreamTitle.Text, RichTextBoxStreamType.RichText)
+            Me.rtfDreams.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\Lucid\" + SelDir & "\" & Me.lblDreamTitle.Text, RichTextBoxStreamType.PlainText)
         ElseIf SelDir = "Lucidity" Then
             ' Lucidity texts are stored per language, not per dreamer, so every dreamer using Lang
             ' sees the same edits.
-            Me.rtfDreams.SaveFile(Dir_LD & "Languages\" & Lang & "\Lucidity\" & Me.lblDreamTitle.Text, RichTextBoxStreamType.RichText)
+            Me.rtfDreams.SaveFile(Dir_LD & "Languages\" & Lang & "\Lucidity\" & Me.lblDreamTitle.Text, RichTextBoxStreamType.PlainText)
         ElseIf SelDir = "Cycles" Then
             ' Output mode replaces the whole file named in lstCycles.Tag, so every row shown in
             ' the list is written back each time.
@@ -248,7 +248,7 @@ Partial Public Class formLD
         Else
             ' Settings is matched above and writes nothing. Any other section saves under a folder
             ' named exactly like SelDir, so section names and folder names must stay in step.
-            Me.rtfDreams.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\" + SelDir & "\" & Me.lblDreamTitle.Text, RichTextBoxStreamType.RichText)
+            Me.rtfDreams.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\" + SelDir & "\" & Me.lblDreamTitle.Text, RichTextBoxStreamType.PlainText)
         End If
         ' A bold Save label marks unsaved changes, and the section switches read it to decide
         ' whether to ask. Copying lblNew's font clears it.

@@ -220,9 +220,9 @@ Partial Class formLD
         Me.imgLogo.Location = New System.Drawing.Point(0, 0)
         Me.imgLogo.Name = "imgLogo"
         Me.imgLogo.Size = New System.Drawing.Size(800, 600)
+        Me.imgLogo.BackColor = System.Drawing.Color.MidnightBlue
         Me.imgLogo.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.imgLogo.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
-        Me.imgLogo.BackColor = System.Drawing.Color.MidnightBlue
         Me.imgLogo.Controls.Add(Me.lblLogo)
         '
         'lblLogo
@@ -239,6 +239,7 @@ Partial Class formLD
         Me.imgMin.Location = New System.Drawing.Point(735, 5)
         Me.imgMin.Name = "imgMin"
         Me.imgMin.Size = New System.Drawing.Size(20, 20)
+        Me.imgMin.BackColor = System.Drawing.Color.SlateGray
         Me.imgMin.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgMin.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -247,6 +248,7 @@ Partial Class formLD
         Me.imgMax.Location = New System.Drawing.Point(755, 5)
         Me.imgMax.Name = "imgMax"
         Me.imgMax.Size = New System.Drawing.Size(20, 20)
+        Me.imgMax.BackColor = System.Drawing.Color.SlateGray
         Me.imgMax.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgMax.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -255,6 +257,7 @@ Partial Class formLD
         Me.imgExit.Location = New System.Drawing.Point(775, 5)
         Me.imgExit.Name = "imgExit"
         Me.imgExit.Size = New System.Drawing.Size(20, 20)
+        Me.imgExit.BackColor = System.Drawing.Color.SlateGray
         Me.imgExit.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgExit.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -343,6 +346,7 @@ Partial Class formLD
         Me.imgExitGraph.Location = New System.Drawing.Point(755, 160)
         Me.imgExitGraph.Name = "imgExitGraph"
         Me.imgExitGraph.Size = New System.Drawing.Size(20, 20)
+        Me.imgExitGraph.BackColor = System.Drawing.Color.SlateGray
         Me.imgExitGraph.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgExitGraph.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         Me.imgExitGraph.Visible = False
@@ -360,6 +364,7 @@ Partial Class formLD
         Me.imgExitCompare.Location = New System.Drawing.Point(755, 160)
         Me.imgExitCompare.Name = "imgExitCompare"
         Me.imgExitCompare.Size = New System.Drawing.Size(20, 20)
+        Me.imgExitCompare.BackColor = System.Drawing.Color.SlateGray
         Me.imgExitCompare.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgExitCompare.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         Me.imgExitCompare.Visible = False
@@ -464,6 +469,7 @@ Partial Class formLD
         Me.imgCalculate.Location = New System.Drawing.Point(551, 8)
         Me.imgCalculate.Name = "imgCalculate"
         Me.imgCalculate.Size = New System.Drawing.Size(20, 20)
+        Me.imgCalculate.BackColor = System.Drawing.Color.SlateGray
         Me.imgCalculate.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgCalculate.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -575,6 +581,7 @@ Partial Class formLD
         Me.imgDf.Location = New System.Drawing.Point(0, 10)
         Me.imgDf.Name = "imgDf"
         Me.imgDf.Size = New System.Drawing.Size(781, 480)
+        Me.imgDf.BackColor = System.Drawing.Color.SlateGray
         Me.imgDf.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgDf.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -610,6 +617,7 @@ Partial Class formLD
         Me.imgLucidity.Location = New System.Drawing.Point(18, 10)
         Me.imgLucidity.Name = "imgLucidity"
         Me.imgLucidity.Size = New System.Drawing.Size(20, 20)
+        Me.imgLucidity.BackColor = System.Drawing.Color.SlateGray
         Me.imgLucidity.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgLucidity.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -626,6 +634,7 @@ Partial Class formLD
         Me.imgCycles.Location = New System.Drawing.Point(64, 10)
         Me.imgCycles.Name = "imgCycles"
         Me.imgCycles.Size = New System.Drawing.Size(20, 20)
+        Me.imgCycles.BackColor = System.Drawing.Color.SlateGray
         Me.imgCycles.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgCycles.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -642,6 +651,7 @@ Partial Class formLD
         Me.imgChecks.Location = New System.Drawing.Point(110, 10)
         Me.imgChecks.Name = "imgChecks"
         Me.imgChecks.Size = New System.Drawing.Size(20, 20)
+        Me.imgChecks.BackColor = System.Drawing.Color.SlateGray
         Me.imgChecks.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgChecks.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -658,6 +668,7 @@ Partial Class formLD
         Me.imgIncubation.Location = New System.Drawing.Point(156, 10)
         Me.imgIncubation.Name = "imgIncubation"
         Me.imgIncubation.Size = New System.Drawing.Size(20, 20)
+        Me.imgIncubation.BackColor = System.Drawing.Color.SlateGray
         Me.imgIncubation.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgIncubation.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -674,6 +685,7 @@ Partial Class formLD
         Me.imgMeditation.Location = New System.Drawing.Point(202, 10)
         Me.imgMeditation.Name = "imgMeditation"
         Me.imgMeditation.Size = New System.Drawing.Size(20, 20)
+        Me.imgMeditation.BackColor = System.Drawing.Color.SlateGray
         Me.imgMeditation.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgMeditation.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -690,6 +702,7 @@ Partial Class formLD
         Me.imgLessons.Location = New System.Drawing.Point(248, 10)
         Me.imgLessons.Name = "imgLessons"
         Me.imgLessons.Size = New System.Drawing.Size(20, 20)
+        Me.imgLessons.BackColor = System.Drawing.Color.SlateGray
         Me.imgLessons.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgLessons.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -774,6 +787,7 @@ Partial Class formLD
         Me.imgMerlin.Location = New System.Drawing.Point(416, 78)
         Me.imgMerlin.Name = "imgMerlin"
         Me.imgMerlin.Size = New System.Drawing.Size(20, 20)
+        Me.imgMerlin.BackColor = System.Drawing.Color.SlateGray
         Me.imgMerlin.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgMerlin.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -829,7 +843,7 @@ Partial Class formLD
         '
         Me.frmLeft.Location = New System.Drawing.Point(5, 97)
         Me.frmLeft.Name = "frmLeft"
-        Me.frmLeft.Size = New System.Drawing.Size(490, 50)
+        Me.frmLeft.Size = New System.Drawing.Size(494, 50)
         Me.frmLeft.Controls.Add(Me.imgCut)
         Me.frmLeft.Controls.Add(Me.imgCopy)
         Me.frmLeft.Controls.Add(Me.imgPaste)
@@ -847,6 +861,7 @@ Partial Class formLD
         Me.imgCut.Location = New System.Drawing.Point(8, 16)
         Me.imgCut.Name = "imgCut"
         Me.imgCut.Size = New System.Drawing.Size(20, 20)
+        Me.imgCut.BackColor = System.Drawing.Color.SlateGray
         Me.imgCut.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgCut.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -855,6 +870,7 @@ Partial Class formLD
         Me.imgCopy.Location = New System.Drawing.Point(32, 16)
         Me.imgCopy.Name = "imgCopy"
         Me.imgCopy.Size = New System.Drawing.Size(20, 20)
+        Me.imgCopy.BackColor = System.Drawing.Color.SlateGray
         Me.imgCopy.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgCopy.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -863,6 +879,7 @@ Partial Class formLD
         Me.imgPaste.Location = New System.Drawing.Point(56, 16)
         Me.imgPaste.Name = "imgPaste"
         Me.imgPaste.Size = New System.Drawing.Size(20, 20)
+        Me.imgPaste.BackColor = System.Drawing.Color.SlateGray
         Me.imgPaste.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgPaste.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -871,6 +888,7 @@ Partial Class formLD
         Me.imgUndo.Location = New System.Drawing.Point(80, 16)
         Me.imgUndo.Name = "imgUndo"
         Me.imgUndo.Size = New System.Drawing.Size(20, 20)
+        Me.imgUndo.BackColor = System.Drawing.Color.SlateGray
         Me.imgUndo.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgUndo.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -879,6 +897,7 @@ Partial Class formLD
         Me.imgSearch.Location = New System.Drawing.Point(112, 16)
         Me.imgSearch.Name = "imgSearch"
         Me.imgSearch.Size = New System.Drawing.Size(20, 20)
+        Me.imgSearch.BackColor = System.Drawing.Color.SlateGray
         Me.imgSearch.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgSearch.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -899,6 +918,7 @@ Partial Class formLD
         Me.imgGraph.Location = New System.Drawing.Point(344, 16)
         Me.imgGraph.Name = "imgGraph"
         Me.imgGraph.Size = New System.Drawing.Size(20, 20)
+        Me.imgGraph.BackColor = System.Drawing.Color.SlateGray
         Me.imgGraph.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgGraph.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -913,6 +933,7 @@ Partial Class formLD
         Me.imgCompare.Location = New System.Drawing.Point(414, 16)
         Me.imgCompare.Name = "imgCompare"
         Me.imgCompare.Size = New System.Drawing.Size(20, 20)
+        Me.imgCompare.BackColor = System.Drawing.Color.SlateGray
         Me.imgCompare.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgCompare.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -958,14 +979,16 @@ Partial Class formLD
         Me.imgDreams.Location = New System.Drawing.Point(8, 10)
         Me.imgDreams.Name = "imgDreams"
         Me.imgDreams.Size = New System.Drawing.Size(32, 32)
+        Me.imgDreams.BackColor = System.Drawing.Color.SlateGray
         Me.imgDreams.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgDreams.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
         'lblDreams
         '
-        Me.lblDreams.Location = New System.Drawing.Point(-4, 44)
+        Me.lblDreams.Location = New System.Drawing.Point(-5, 44)
         Me.lblDreams.Name = "lblDreams"
-        Me.lblDreams.Size = New System.Drawing.Size(56, 14)
+        Me.lblDreams.Size = New System.Drawing.Size(58, 14)
+        Me.lblDreams.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.5!)
         Me.lblDreams.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'imgCharacters
@@ -973,14 +996,16 @@ Partial Class formLD
         Me.imgCharacters.Location = New System.Drawing.Point(66, 10)
         Me.imgCharacters.Name = "imgCharacters"
         Me.imgCharacters.Size = New System.Drawing.Size(32, 32)
+        Me.imgCharacters.BackColor = System.Drawing.Color.SlateGray
         Me.imgCharacters.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgCharacters.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
         'lblCharacters
         '
-        Me.lblCharacters.Location = New System.Drawing.Point(54, 44)
+        Me.lblCharacters.Location = New System.Drawing.Point(53, 44)
         Me.lblCharacters.Name = "lblCharacters"
-        Me.lblCharacters.Size = New System.Drawing.Size(56, 14)
+        Me.lblCharacters.Size = New System.Drawing.Size(58, 14)
+        Me.lblCharacters.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.5!)
         Me.lblCharacters.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'imgThemes
@@ -988,14 +1013,16 @@ Partial Class formLD
         Me.imgThemes.Location = New System.Drawing.Point(124, 10)
         Me.imgThemes.Name = "imgThemes"
         Me.imgThemes.Size = New System.Drawing.Size(32, 32)
+        Me.imgThemes.BackColor = System.Drawing.Color.SlateGray
         Me.imgThemes.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgThemes.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
         'lblThemes
         '
-        Me.lblThemes.Location = New System.Drawing.Point(112, 44)
+        Me.lblThemes.Location = New System.Drawing.Point(111, 44)
         Me.lblThemes.Name = "lblThemes"
-        Me.lblThemes.Size = New System.Drawing.Size(56, 14)
+        Me.lblThemes.Size = New System.Drawing.Size(58, 14)
+        Me.lblThemes.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.5!)
         Me.lblThemes.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'imgAnchors
@@ -1003,14 +1030,16 @@ Partial Class formLD
         Me.imgAnchors.Location = New System.Drawing.Point(182, 10)
         Me.imgAnchors.Name = "imgAnchors"
         Me.imgAnchors.Size = New System.Drawing.Size(32, 32)
+        Me.imgAnchors.BackColor = System.Drawing.Color.SlateGray
         Me.imgAnchors.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgAnchors.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
         'lblAnchors
         '
-        Me.lblAnchors.Location = New System.Drawing.Point(170, 44)
+        Me.lblAnchors.Location = New System.Drawing.Point(169, 44)
         Me.lblAnchors.Name = "lblAnchors"
-        Me.lblAnchors.Size = New System.Drawing.Size(56, 14)
+        Me.lblAnchors.Size = New System.Drawing.Size(58, 14)
+        Me.lblAnchors.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.5!)
         Me.lblAnchors.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'imgLocations
@@ -1018,14 +1047,16 @@ Partial Class formLD
         Me.imgLocations.Location = New System.Drawing.Point(240, 10)
         Me.imgLocations.Name = "imgLocations"
         Me.imgLocations.Size = New System.Drawing.Size(32, 32)
+        Me.imgLocations.BackColor = System.Drawing.Color.SlateGray
         Me.imgLocations.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgLocations.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
         'lblLocations
         '
-        Me.lblLocations.Location = New System.Drawing.Point(228, 44)
+        Me.lblLocations.Location = New System.Drawing.Point(227, 44)
         Me.lblLocations.Name = "lblLocations"
-        Me.lblLocations.Size = New System.Drawing.Size(56, 14)
+        Me.lblLocations.Size = New System.Drawing.Size(58, 14)
+        Me.lblLocations.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.5!)
         Me.lblLocations.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'imgObjects
@@ -1033,14 +1064,16 @@ Partial Class formLD
         Me.imgObjects.Location = New System.Drawing.Point(298, 10)
         Me.imgObjects.Name = "imgObjects"
         Me.imgObjects.Size = New System.Drawing.Size(32, 32)
+        Me.imgObjects.BackColor = System.Drawing.Color.SlateGray
         Me.imgObjects.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgObjects.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
         'lblObjects
         '
-        Me.lblObjects.Location = New System.Drawing.Point(286, 44)
+        Me.lblObjects.Location = New System.Drawing.Point(285, 44)
         Me.lblObjects.Name = "lblObjects"
-        Me.lblObjects.Size = New System.Drawing.Size(56, 14)
+        Me.lblObjects.Size = New System.Drawing.Size(58, 14)
+        Me.lblObjects.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.5!)
         Me.lblObjects.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'imgLucid
@@ -1048,14 +1081,16 @@ Partial Class formLD
         Me.imgLucid.Location = New System.Drawing.Point(356, 10)
         Me.imgLucid.Name = "imgLucid"
         Me.imgLucid.Size = New System.Drawing.Size(32, 32)
+        Me.imgLucid.BackColor = System.Drawing.Color.SlateGray
         Me.imgLucid.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgLucid.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
         'lblLucid
         '
-        Me.lblLucid.Location = New System.Drawing.Point(344, 44)
+        Me.lblLucid.Location = New System.Drawing.Point(343, 44)
         Me.lblLucid.Name = "lblLucid"
-        Me.lblLucid.Size = New System.Drawing.Size(56, 14)
+        Me.lblLucid.Size = New System.Drawing.Size(58, 14)
+        Me.lblLucid.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.5!)
         Me.lblLucid.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'imgSettings
@@ -1063,14 +1098,16 @@ Partial Class formLD
         Me.imgSettings.Location = New System.Drawing.Point(414, 10)
         Me.imgSettings.Name = "imgSettings"
         Me.imgSettings.Size = New System.Drawing.Size(32, 32)
+        Me.imgSettings.BackColor = System.Drawing.Color.SlateGray
         Me.imgSettings.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgSettings.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
         'lblSettings
         '
-        Me.lblSettings.Location = New System.Drawing.Point(402, 44)
+        Me.lblSettings.Location = New System.Drawing.Point(401, 44)
         Me.lblSettings.Name = "lblSettings"
-        Me.lblSettings.Size = New System.Drawing.Size(56, 14)
+        Me.lblSettings.Size = New System.Drawing.Size(58, 14)
+        Me.lblSettings.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.5!)
         Me.lblSettings.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'imgAbout
@@ -1078,14 +1115,16 @@ Partial Class formLD
         Me.imgAbout.Location = New System.Drawing.Point(472, 10)
         Me.imgAbout.Name = "imgAbout"
         Me.imgAbout.Size = New System.Drawing.Size(32, 32)
+        Me.imgAbout.BackColor = System.Drawing.Color.SlateGray
         Me.imgAbout.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgAbout.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
         'lblAbout
         '
-        Me.lblAbout.Location = New System.Drawing.Point(460, 44)
+        Me.lblAbout.Location = New System.Drawing.Point(459, 44)
         Me.lblAbout.Name = "lblAbout"
-        Me.lblAbout.Size = New System.Drawing.Size(56, 14)
+        Me.lblAbout.Size = New System.Drawing.Size(58, 14)
+        Me.lblAbout.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.5!)
         Me.lblAbout.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'lnPos
@@ -1099,6 +1138,7 @@ Partial Class formLD
         Me.imgNew.Location = New System.Drawing.Point(540, 10)
         Me.imgNew.Name = "imgNew"
         Me.imgNew.Size = New System.Drawing.Size(32, 32)
+        Me.imgNew.BackColor = System.Drawing.Color.SlateGray
         Me.imgNew.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgNew.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -1114,6 +1154,7 @@ Partial Class formLD
         Me.imgSave.Location = New System.Drawing.Point(598, 10)
         Me.imgSave.Name = "imgSave"
         Me.imgSave.Size = New System.Drawing.Size(32, 32)
+        Me.imgSave.BackColor = System.Drawing.Color.SlateGray
         Me.imgSave.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgSave.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -1129,6 +1170,7 @@ Partial Class formLD
         Me.imgMerlinHouse.Location = New System.Drawing.Point(660, 10)
         Me.imgMerlinHouse.Name = "imgMerlinHouse"
         Me.imgMerlinHouse.Size = New System.Drawing.Size(32, 32)
+        Me.imgMerlinHouse.BackColor = System.Drawing.Color.SlateGray
         Me.imgMerlinHouse.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgMerlinHouse.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -1191,6 +1233,7 @@ Partial Class formLD
         Me.imgBack.Location = New System.Drawing.Point(210, 28)
         Me.imgBack.Name = "imgBack"
         Me.imgBack.Size = New System.Drawing.Size(16, 16)
+        Me.imgBack.BackColor = System.Drawing.Color.SlateGray
         Me.imgBack.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgBack.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -1199,6 +1242,7 @@ Partial Class formLD
         Me.imgPlay.Location = New System.Drawing.Point(228, 28)
         Me.imgPlay.Name = "imgPlay"
         Me.imgPlay.Size = New System.Drawing.Size(16, 16)
+        Me.imgPlay.BackColor = System.Drawing.Color.SlateGray
         Me.imgPlay.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgPlay.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -1207,6 +1251,7 @@ Partial Class formLD
         Me.imgPause.Location = New System.Drawing.Point(228, 28)
         Me.imgPause.Name = "imgPause"
         Me.imgPause.Size = New System.Drawing.Size(16, 16)
+        Me.imgPause.BackColor = System.Drawing.Color.SlateGray
         Me.imgPause.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgPause.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         Me.imgPause.Visible = False
@@ -1216,6 +1261,7 @@ Partial Class formLD
         Me.imgStop.Location = New System.Drawing.Point(244, 28)
         Me.imgStop.Name = "imgStop"
         Me.imgStop.Size = New System.Drawing.Size(16, 16)
+        Me.imgStop.BackColor = System.Drawing.Color.SlateGray
         Me.imgStop.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgStop.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -1224,6 +1270,7 @@ Partial Class formLD
         Me.imgForward.Location = New System.Drawing.Point(260, 28)
         Me.imgForward.Name = "imgForward"
         Me.imgForward.Size = New System.Drawing.Size(16, 16)
+        Me.imgForward.BackColor = System.Drawing.Color.SlateGray
         Me.imgForward.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgForward.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -1256,6 +1303,7 @@ Partial Class formLD
         Me.imgDelete.Location = New System.Drawing.Point(3, 405)
         Me.imgDelete.Name = "imgDelete"
         Me.imgDelete.Size = New System.Drawing.Size(20, 20)
+        Me.imgDelete.BackColor = System.Drawing.Color.SlateGray
         Me.imgDelete.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.imgDelete.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         '
@@ -1301,6 +1349,7 @@ Partial Class formLD
         Me.PictureBox2.Location = New System.Drawing.Point(0, 0)
         Me.PictureBox2.Name = "PictureBox2"
         Me.PictureBox2.Size = New System.Drawing.Size(20, 20)
+        Me.PictureBox2.BackColor = System.Drawing.Color.SlateGray
         Me.PictureBox2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.PictureBox2.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         Me.PictureBox2.Visible = False

@@ -79,6 +79,7 @@ Partial Class formSave
 		Me.imgYes.Name = "imgYes"
 		Me.imgYes.Size = New System.Drawing.Size(20, 20)
 		Me.imgYes.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+		Me.imgYes.BackColor = System.Drawing.Color.SlateGray
 		'
 		'lblYes
 		'
@@ -93,6 +94,7 @@ Partial Class formSave
 		Me.imgNo.Name = "imgNo"
 		Me.imgNo.Size = New System.Drawing.Size(20, 20)
 		Me.imgNo.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+		Me.imgNo.BackColor = System.Drawing.Color.SlateGray
 		'
 		'lblNo
 		'
@@ -107,6 +109,7 @@ Partial Class formSave
 		Me.imgCancel.Name = "imgCancel"
 		Me.imgCancel.Size = New System.Drawing.Size(20, 20)
 		Me.imgCancel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+		Me.imgCancel.BackColor = System.Drawing.Color.SlateGray
 		'
 		'lblCancel
 		'

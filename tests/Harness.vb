@@ -22,7 +22,8 @@ Public Class Harness
     Private ReadOnly Answers As New List(Of Timer)
 
     ''' <param name="LoadedTimes">0 is a first start, which plays the Intro script.</param>
-    Public Sub New(Optional ByVal LoadedTimes As Integer = 1)
+    ''' <param name="Setup">Runs on the data copy before the program starts.</param>
+    Public Sub New(Optional ByVal LoadedTimes As Integer = 1, Optional ByVal Setup As Action(Of Harness) = Nothing)
         For Each Field In Fresh
             Field.Key.SetValue(Nothing, Copy(Field.Value))
         Next
@@ -31,6 +32,7 @@ Public Class Harness
         Dim Fields As List(Of String) = File.ReadAllLines(Settings).ToList()
         Fields(Fields.Count - 1) = CStr(LoadedTimes)
         File.WriteAllLines(Settings, Fields)
+        If Setup IsNot Nothing Then Setup(Me)
         Directory.SetCurrentDirectory(Dir)
         Form = New formLD()
         Form.Show()
@@ -52,6 +54,39 @@ Public Class Harness
 
     Public Function Ctl(Of T As Control)(ByVal Name As String) As T
         Return CType(Form.Controls.Find(Name, True)(0), T)
+    End Function
+
+    ''' <summary>Writes a file below the dreamer's folder; Parts name its folders and the file.</summary>
+    Public Function Write(ByVal Text As String, ParamArray Parts() As String) As String
+        Dim Name As String = Path.Combine({Dreamer}.Concat(Parts).ToArray())
+        Directory.CreateDirectory(Path.GetDirectoryName(Name))
+        File.WriteAllText(Name, Text)
+        Return Name
+    End Function
+
+    Public Function Read(ParamArray Parts() As String) As String
+        Return File.ReadAllText(Path.Combine({Dreamer}.Concat(Parts).ToArray()))
+    End Function
+
+    Public Function Exists(ParamArray Parts() As String) As Boolean
+        Return File.Exists(Path.Combine({Dreamer}.Concat(Parts).ToArray()))
+    End Function
+
+    ''' <summary>The node of trvDreams that the texts name, from the top.</summary>
+    Public Function Node(ParamArray Texts() As String) As TreeNode
+        Dim Nodes As TreeNodeCollection = Ctl(Of TreeView)("trvDreams").Nodes
+        Dim Found As TreeNode = Nothing
+        For Each Text As String In Texts
+            Found = Nodes.Cast(Of TreeNode)().First(Function(N) N.Text = Text)
+            Nodes = Found.Nodes
+        Next
+        Return Found
+    End Function
+
+    ''' <summary>The texts of a node's children, or of trvDreams' top nodes.</summary>
+    Public Function Names(Optional ByVal Parent As TreeNode = Nothing) As String()
+        Dim Nodes As TreeNodeCollection = If(Parent Is Nothing, Ctl(Of TreeView)("trvDreams").Nodes, Parent.Nodes)
+        Return Nodes.Cast(Of TreeNode)().Select(Function(N) N.Text).ToArray()
     End Function
 
     Public Shared Function GetGlobal(ByVal Name As String) As Object

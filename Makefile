@@ -5,8 +5,9 @@ TESTS = tests/bin/Release/net48
 RUNNER = $(HOME)/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 JOURNAL = journal
 export MONO_IOMAP = all
-# Without a display, run under a virtual one.
-X = $(if $(DISPLAY),,xvfb-run -a -s "-screen 0 1280x1024x24")
+# Without a display, run under a virtual one, with a window manager for the window states.
+X = $(if $(DISPLAY),sh -c,xvfb-run -a -s "-screen 0 1280x1024x24" sh -c)
+WM = $(if $(DISPLAY),,openbox >/dev/null 2>&1 &)
 
 build:
 	dotnet build -c Release -v q -clp:ErrorsOnly tests/Tests.vbproj
@@ -16,10 +17,10 @@ build:
 	done
 
 test: build
-	cd $(TESTS) && LD_PRELOAD=$(CURDIR)/$(TESTS)/libslashes.so $(X) mono $(RUNNER) Tests.exe -parallel none -noshadow
+	cd $(TESTS) && LD_PRELOAD=$(CURDIR)/$(TESTS)/libslashes.so $(X) "$(WM) mono --debug $(RUNNER) Tests.exe -parallel none -noshadow"
 
 start: build
 	[ -d $(JOURNAL) ] || cp -r data $(JOURNAL)
-	cd $(JOURNAL) && LD_PRELOAD=$(CURDIR)/$(OUT)/libslashes.so $(X) mono $(CURDIR)/$(OUT)/LiquidDreamII.exe
+	cd $(JOURNAL) && LD_PRELOAD=$(CURDIR)/$(OUT)/libslashes.so $(X) "$(WM) mono $(CURDIR)/$(OUT)/LiquidDreamII.exe"
 
 .PHONY: build test start

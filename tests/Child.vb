@@ -2,7 +2,7 @@ Imports Liquid_Dream_II
 
 ''' <summary>
 ''' Exit ends the process with End, so its test runs formLD in a child process, "Tests.exe exit":
-''' it prints the working folder and each step, and ends by clicking imgExit.
+''' it prints the working folder and each step, and ends through the tray menu's Exit.
 ''' </summary>
 Public Module Child
     Sub Main(ByVal Args() As String)
@@ -20,7 +20,7 @@ Public Module Child
         H.Ctl(Of Label)("ln4").Left = 260
         H.Form.Width = 900
         Console.Out.Flush()
-        H.Run("imgExit_Click")
+        H.Part(Of NotifyIcon)("tskIcon").ContextMenu.MenuItems(4).PerformClick()
         Console.WriteLine("STILL RUNNING")
     End Sub
 End Module

@@ -89,6 +89,11 @@ Public Class Harness
         Return Nodes.Cast(Of TreeNode)().Select(Function(N) N.Text).ToArray()
     End Function
 
+    ''' <summary>A control or component of formLD, by its field name.</summary>
+    Public Function Part(Of T)(ByVal Name As String) As T
+        Return CType(GetType(formLD).GetProperty(Name, Any).GetValue(Form), T)
+    End Function
+
     Public Shared Function GetGlobal(ByVal Name As String) As Object
         Return State.GetField(Name).GetValue(Nothing)
     End Function
@@ -102,7 +107,7 @@ Public Class Harness
         Return Invoke(Form, Name, Args)
     End Function
 
-    Private Shared Function Invoke(ByVal Target As Object, ByVal Name As String, ByVal Args() As Object) As Object
+    Public Shared Function Invoke(ByVal Target As Object, ByVal Name As String, ParamArray Args() As Object) As Object
         Dim Method As MethodInfo = Target.GetType().GetMethod(Name, Any)
         If Args.Length = 0 AndAlso Method.GetParameters().Length = 2 Then Args = {Target, EventArgs.Empty}
         Try
@@ -122,9 +127,9 @@ Public Class Harness
                 Watch.Stop()
                 Asked += 1
                 If Key = Nothing Then
-                    Invoke(Prompt, "img" & Button & "_Click", {})
+                    Invoke(Prompt, "img" & Button & "_Click")
                 Else
-                    Invoke(Prompt, "OnKeyPress", {New KeyPressEventArgs(Key)})
+                    Invoke(Prompt, "OnKeyPress", New KeyPressEventArgs(Key))
                 End If
             End Sub
         Answers.Add(Watch)

@@ -168,6 +168,181 @@ Public Class JobTests
         End Using
     End Sub
 
+    <Fact> Public Sub GraphDreamsAndPieces()
+        Using H As New Harness(Setup:=Sub(S)
+                                          S.Write("A wizard.", "Characters", "Merlin")
+                                          S.Write("Merlin in the forest.", "Dreams", "2025", "06", "02  Wizard")
+                                          S.Write("Nobody.", "Dreams", "2025", "06", "09  Empty")
+                                      End Sub)
+            Dim Chart As AxMSChart20Lib.AxMSChart = H.Ctl(Of AxMSChart20Lib.AxMSChart)("Graph")
+            H.Node("2025", "06", "02  Wizard").Checked = True
+            H.Node("2025", "06", "09  Empty").Checked = True
+            H.Run("imgGraph_Click")
+            Assert.True(Chart.Visible)
+            Assert.Equal({5, 2}, {Chart.RowCount, Chart.ColumnCount})
+            Chart.Row = 1 : Chart.Column = 1
+            Assert.Equal({"Characters", "02  Wizard", "1"}, {Chart.RowLabel, Chart.ColumnLabel, Chart.Data})
+            Chart.Column = 2
+            Assert.Equal({"09  Empty", "0"}, {Chart.ColumnLabel, Chart.Data})
+            H.Run("imgExitGraph_Click")
+            Assert.False(Chart.Visible)
+            H.Run("imgCharacters_Click")
+            H.Node("Merlin").Checked = True
+            H.Run("lblGraph_Click")
+            Assert.Equal({2, 1}, {Chart.RowCount, Chart.ColumnCount})
+            Chart.Row = 1 : Chart.Column = 1
+            Assert.Equal({"2025-06", "Merlin", "1"}, {Chart.RowLabel, Chart.ColumnLabel, Chart.Data})
+            Chart.Row = 2
+            Assert.Equal({Y & "-" & M, "0"}, {Chart.RowLabel, Chart.Data})
+            Assert.Equal("1 Dream Found", H.Ctl(Of ComboBox)("cmbSearch").Text)
+            H.Ctl(Of ComboBox)("cmbGraph").SelectedIndex = 4
+            Assert.Equal(MSChart20Lib.VtChChartType.VtChChartType3dBar, Chart.chartType)
+        End Using
+    End Sub
+
+    <Fact> Public Sub CompareDreams()
+        Using H As New Harness(Setup:=Sub(S)
+                                          S.Write("A dragon in the castle by the forest.", "Dreams", "2025", "06", "02  Quest")
+                                          S.Write("Sand and sea.", "Dreams", "2025", "06", "09  Beach")
+                                      End Sub)
+            H.Ctl(Of RichTextBox)("rtfDreams").Text = "forest castle dragon."
+            H.Run("imgCompare_Click")
+            Dim Scores As ListView = H.Ctl(Of ListView)("lstV")
+            Assert.True(H.Pump(Function() Scores.Visible))
+            Dim Rows = Scores.Items.Cast(Of ListViewItem)().Select(Function(R) R.SubItems(1).Text & " " & R.SubItems(3).Text)
+            Assert.Equal({"2025\06\02  Quest 100%", "2025\06\09  Beach 0%", Y & "\" & M & "\00  Liquid Dream 0%"}, Rows)
+            Dim Found As ComboBox = H.Ctl(Of ComboBox)("cmbSearch")
+            Assert.Equal({"2025\06\02  Quest -  18"}, Found.Items.Cast(Of String)())
+            Assert.Equal("1 Dream Found", Found.Text)
+            Dim Words As TreeView = H.Ctl(Of TreeView)("trvCompare")
+            Assert.Equal({"forest", "castle", "dragon"}, Words.Nodes.Cast(Of TreeNode)().Select(Function(N) N.Text))
+            Words.Nodes(2).Checked = True
+            H.Run("imgObjects_Click")
+            Assert.Equal("dragon", H.Read("Objects", "dragon").TrimEnd())
+            Assert.Equal(2, Words.Nodes.Count)
+            H.Run("imgExitCompare_Click")
+            Assert.False(H.Ctl(Of GroupBox)("frmCompare").Visible)
+            Assert.Equal("Dreams", Harness.GetGlobal("SelDir"))
+        End Using
+    End Sub
+
+    <Fact> Public Sub Settings()
+        Using H As New Harness(Setup:=Sub(S)
+                                          Dim Other As String = Path.Combine(S.Dir, "Languages", "Other")
+                                          FileIO.FileSystem.CopyDirectory(Path.Combine(S.Dir, "Languages", "English"), Other)
+                                          File.WriteAllText(Path.Combine(Other, "Data.ldl"), File.ReadAllText(Path.Combine(Other, "Data.ldl")).Replace("""New""", """Fresh"""))
+                                          Directory.CreateDirectory(Path.Combine(S.Dir, "DreamScapes", "Day"))
+                                          File.WriteAllText(Path.Combine(S.Dir, "DreamScapes", "Day", "Settings.lds"), """White"",""Gray"",""Black"",""Gray"",""Gray"",""Gray""")
+                                      End Sub)
+            H.Run("imgSettings_Click")
+            Assert.True(H.Ctl(Of GroupBox)("frmSettings").Visible)
+            Dim Languages As ComboBox = H.Ctl(Of ComboBox)("cmbLanguages")
+            Dim Scapes As ComboBox = H.Ctl(Of ComboBox)("cmbDreamScapes")
+            Assert.Equal({"English", "Other"}, Languages.Items.Cast(Of String)())
+            Assert.Equal({"Base", "Day"}, Scapes.Items.Cast(Of String)())
+            Assert.Equal({"Intro", "Tour"}, H.Ctl(Of ComboBox)("cmbMerlin").Items.Cast(Of String)())
+            Assert.Equal("English", Languages.Text)
+            Languages.SelectedItem = "Other"
+            Assert.Equal("Fresh", H.Ctl(Of Label)("lblNew").Text)
+            Scapes.SelectedItem = "Day"
+            Assert.Equal(Color.FromName("White"), H.Form.BackColor)
+            Dim Opacity As TextBox = H.Ctl(Of TextBox)("txtOpacity")
+            Opacity.Text = "25"
+            Assert.Equal({"40", "0.4"}, {Opacity.Text, CStr(H.Form.Opacity)})
+            Opacity.Text = "150"
+            Assert.Equal({"100", "1"}, {Opacity.Text, CStr(H.Form.Opacity)})
+        End Using
+    End Sub
+
+    <Fact> Public Sub About()
+        Using H As New Harness()
+            H.Run("imgAbout_Click")
+            Assert.True(H.Ctl(Of GroupBox)("frmAbout").Visible)
+            Assert.False(H.Ctl(Of PictureBox)("imgNew").Enabled)
+            Assert.False(H.Ctl(Of PictureBox)("imgSave").Enabled)
+            Assert.Equal("About", Harness.GetGlobal("SelDir"))
+        End Using
+    End Sub
+
+    <Fact> Public Sub WindowStatesLayoutAndBorders()
+        Using H As New Harness()
+            H.Run("imgMin_Click")
+            Assert.True(H.Pump(Function() H.Form.WindowState = FormWindowState.Minimized, 3000))
+            H.Form.WindowState = FormWindowState.Normal
+            Assert.True(H.Pump(Function() H.Form.WindowState = FormWindowState.Normal, 3000))
+            ' imgMax's own click; Mono's WindowState never reports Maximized here (see README).
+            H.Run("lblTitle_DoubleClick")
+            Assert.True(H.Pump(Function() H.Form.Size = Screen.PrimaryScreen.Bounds.Size, 3000))
+            Dim Width As Integer = H.Form.Width
+            Assert.Equal(Width - 18, H.Ctl(Of GroupBox)("frmDreams").Width)
+            Assert.Equal(Width - 200 - 25, H.Ctl(Of RichTextBox)("rtfDreams").Width)
+            Assert.Equal(Width - 5, H.Ctl(Of PictureBox)("imgExit").Right)
+            Dim Splitter As Label = H.Ctl(Of Label)("ln4")
+            H.Run("ln4_MouseDown", Splitter, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+            Cursor.Position = New Point(500, 400)
+            H.Run("ln4_MouseMove", Splitter, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+            Cursor.Position = New Point(560, 400)
+            H.Run("ln4_MouseMove", Splitter, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+            H.Run("ln4_MouseUp", Splitter, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+            Assert.Equal(260, Splitter.Left)
+            Assert.Equal(255, H.Ctl(Of TreeView)("trvDreams").Width)
+            Assert.Equal(265, H.Ctl(Of RichTextBox)("rtfDreams").Left)
+            Assert.Equal(13L, H.Run("FormHotspot", 2L, 2L))
+            Assert.Equal(17L, H.Run("FormHotspot", CLng(Width - 2), CLng(H.Form.Height - 2)))
+            Assert.Equal(1L, H.Run("FormHotspot", 500L, 300L))
+            H.Run("formLD_MouseMove", H.Form, New MouseEventArgs(MouseButtons.None, 0, 2, 300, 0))
+            Assert.Equal(Cursors.SizeWE, H.Form.Cursor)
+            H.Run("formLD_MouseMove", H.Form, New MouseEventArgs(MouseButtons.None, 0, 500, 2, 0))
+            Assert.Equal(Cursors.SizeNS, H.Form.Cursor)
+        End Using
+    End Sub
+
+    <Fact> Public Sub TrayMenuAndAgentReadTheClipboard()
+        Using H As New Harness()
+            Dim Items As Menu.MenuItemCollection = H.Part(Of NotifyIcon)("tskIcon").ContextMenu.MenuItems
+            Assert.Equal({"Show", "Play", "Stop", "-", "Exit"}, Items.Cast(Of MenuItem)().Select(Function(I) I.Text))
+            Dim Heard As New List(Of String)
+            AddHandler H.Part(Of AxAgentObjects.AxAgent)("Agent").Bookmark, Sub(S, E) If E.bookmarkID = 69 Then Heard.Add(H.Said)
+            Clipboard.SetText("Line one." & vbLf & "Line two.")
+            Items(1).PerformClick()
+            Assert.True(H.Pump(Function() Heard.Count = 2))
+            Assert.Equal({"Line one.", "Line two."}, Heard)
+            Items(1).PerformClick()
+            Items(2).PerformClick()
+            Assert.False(H.Part(Of Timer)("tmrMerlin").Enabled)
+            Assert.Equal("RestPose", H.Playing)
+            H.Run("imgMerlinHouse_Click")
+            Clipboard.SetText("Once more.")
+            Dim Window As Form = Application.OpenForms.Cast(Of Form)().First(Function(F) F.Name = "Merlin")
+            Harness.Invoke(Window, "OnDoubleClick", EventArgs.Empty)
+            Assert.True(H.Pump(Function() Heard.Count = 3))
+            Assert.Equal("Once more.", Heard(2))
+            H.Form.WindowState = FormWindowState.Minimized
+            Items(0).PerformClick()
+            Assert.Equal(FormWindowState.Normal, H.Form.WindowState)
+        End Using
+    End Sub
+
+    <Fact> Public Sub Editing()
+        Using H As New Harness()
+            Dim Dream As RichTextBox = H.Ctl(Of RichTextBox)("rtfDreams")
+            Dream.Text = "Hello world"
+            Dream.Select(6, 5)
+            H.Run("imgCut_Click")
+            Assert.Equal("Hello ", Dream.Text)
+            Assert.Equal("world", Clipboard.GetText())
+            H.Run("imgUndo_Click")
+            Assert.Equal("Hello world", Dream.Text)
+            Clipboard.SetText("Dear ")
+            Dream.Select(0, 0)
+            H.Run("imgPaste_Click")
+            Assert.Equal("Dear Hello world", Dream.Text)
+            Dream.Select(5, 5)
+            H.Run("imgCopy_Click")
+            Assert.Equal("Hello", Clipboard.GetText())
+        End Using
+    End Sub
+
     <Fact> Public Sub Start()
         Using H As New Harness(LoadedTimes:=0)
             Assert.Equal("Characters", H.Ctl(Of Label)("lblCharacters").Text)

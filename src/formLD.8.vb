@@ -252,6 +252,7 @@ Partial Public Class formLD
         End If
         ' A bold Save label marks unsaved changes, and the section switches read it to decide
         ' whether to ask. Copying lblNew's font clears it.
+        Me.rtfSave.Text = Me.rtfDreams.Text
         Me.lblSave.Font = Me.lblNew.Font 'turns bold name off
     End Sub
 

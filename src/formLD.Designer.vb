@@ -176,7 +176,7 @@ Partial Class formLD
         Me.trvDreams = New System.Windows.Forms.TreeView()
         Me.ln4 = New System.Windows.Forms.Label()
         Me.lblDreamTitle = New System.Windows.Forms.Label()
-        Me.txtDreamTitle = New System.Windows.Forms.TextBox()
+        Me.txtDreamTitle = New FocusPassingTextBox()
         Me.imgBack = New System.Windows.Forms.PictureBox()
         Me.imgPlay = New System.Windows.Forms.PictureBox()
         Me.imgPause = New System.Windows.Forms.PictureBox()

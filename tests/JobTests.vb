@@ -68,6 +68,7 @@ Public Class JobTests
             Assert.StartsWith("Welcome", H.Read("Dreams", Y, M, D & "  Flying"))
             Assert.Equal(D & "  Flying", H.Ctl(Of Label)("lblDreamTitle").Text)
             H.Run("imgCharacters_Click")
+            Assert.Equal({"Characters"}, H.Names())
             Rename(H, "Merlin", False)
             Assert.False(H.Exists("Characters", "Characters"))
             Assert.True(H.Exists("Characters", "Merlin"))

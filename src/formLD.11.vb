@@ -81,6 +81,7 @@ Partial Public Class formLD
 			
 			      'ASK TO SAVE BEFORE QUITTING:
 			
+			AskSave("", 4)
 			If MsgAns = "Yes" Then
 				
 				      'IF YES SAVE LESSON:
@@ -97,7 +98,6 @@ Partial Public Class formLD
 				
 				Exit Sub
 			End If
-			AskSave("", 4)
 		End If
 		Default_Images_L()
 		imgIncubation.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & dreamscape & "\imgIncubationb.bmp")
@@ -131,6 +131,7 @@ Partial Public Class formLD
 			
 			      'ASK TO SAVE BEFORE QUITTING:
 			
+			AskSave("", 4)
 			If MsgAns = "Yes" Then
 				
 				      'IF YES SAVE LESSON:
@@ -147,7 +148,6 @@ Partial Public Class formLD
 				
 				Exit Sub
 			End If
-			AskSave("", 4)
 		End If
 		Default_Images_L()
 		imgCycles.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & dreamscape & "\imgCyclesb.bmp")
@@ -186,6 +186,7 @@ Partial Public Class formLD
 			
 			      'ASK TO SAVE BEFORE QUITTING:
 			
+			AskSave("", 4)
 			If MsgAns = "Yes" Then
 				
 				      'IF YES SAVE LESSON:
@@ -202,7 +203,6 @@ Partial Public Class formLD
 				
 				Exit Sub
 			End If
-			AskSave("", 4)
 		End If
 		Default_Images_L()
 		imgMeditation.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & dreamscape & "\imgMeditationb.bmp")

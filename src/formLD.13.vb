@@ -47,6 +47,7 @@ Partial Public Class formLD
         On Error Resume Next
         If SelDir = "Lessons" Then Exit Sub
         If SelDir = "Cycles" Then
+            lstCyclesData.Items.RemoveAt(lstCycles.SelectedIndices(0))
             lstCycles.Items.Remove(lstCycles.SelectedItems(0))
             ' Held True only while the fields are reloaded from the list, and set back to False
             ' before leaving.

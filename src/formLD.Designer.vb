@@ -626,7 +626,7 @@ Partial Class formLD
         Me.lblLucidity.Location = New System.Drawing.Point(4, 31)
         Me.lblLucidity.Name = "lblLucidity"
         Me.lblLucidity.Size = New System.Drawing.Size(48, 12)
-        Me.lblLucidity.Font = New System.Drawing.Font("Microsoft Sans Serif", 6.75!)
+        Me.lblLucidity.Font = New System.Drawing.Font("Microsoft Sans Serif", 6!)
         Me.lblLucidity.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'imgCycles
@@ -643,7 +643,7 @@ Partial Class formLD
         Me.lblCycles.Location = New System.Drawing.Point(50, 31)
         Me.lblCycles.Name = "lblCycles"
         Me.lblCycles.Size = New System.Drawing.Size(48, 12)
-        Me.lblCycles.Font = New System.Drawing.Font("Microsoft Sans Serif", 6.75!)
+        Me.lblCycles.Font = New System.Drawing.Font("Microsoft Sans Serif", 6!)
         Me.lblCycles.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'imgChecks
@@ -660,7 +660,7 @@ Partial Class formLD
         Me.lblChecks.Location = New System.Drawing.Point(96, 31)
         Me.lblChecks.Name = "lblChecks"
         Me.lblChecks.Size = New System.Drawing.Size(48, 12)
-        Me.lblChecks.Font = New System.Drawing.Font("Microsoft Sans Serif", 6.75!)
+        Me.lblChecks.Font = New System.Drawing.Font("Microsoft Sans Serif", 6!)
         Me.lblChecks.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'imgIncubation
@@ -677,7 +677,7 @@ Partial Class formLD
         Me.lblIncubation.Location = New System.Drawing.Point(142, 31)
         Me.lblIncubation.Name = "lblIncubation"
         Me.lblIncubation.Size = New System.Drawing.Size(48, 12)
-        Me.lblIncubation.Font = New System.Drawing.Font("Microsoft Sans Serif", 6.75!)
+        Me.lblIncubation.Font = New System.Drawing.Font("Microsoft Sans Serif", 6!)
         Me.lblIncubation.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'imgMeditation
@@ -694,7 +694,7 @@ Partial Class formLD
         Me.lblMeditation.Location = New System.Drawing.Point(188, 31)
         Me.lblMeditation.Name = "lblMeditation"
         Me.lblMeditation.Size = New System.Drawing.Size(48, 12)
-        Me.lblMeditation.Font = New System.Drawing.Font("Microsoft Sans Serif", 6.75!)
+        Me.lblMeditation.Font = New System.Drawing.Font("Microsoft Sans Serif", 6!)
         Me.lblMeditation.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'imgLessons
@@ -711,7 +711,7 @@ Partial Class formLD
         Me.lblLessons.Location = New System.Drawing.Point(234, 31)
         Me.lblLessons.Name = "lblLessons"
         Me.lblLessons.Size = New System.Drawing.Size(48, 12)
-        Me.lblLessons.Font = New System.Drawing.Font("Microsoft Sans Serif", 6.75!)
+        Me.lblLessons.Font = New System.Drawing.Font("Microsoft Sans Serif", 6!)
         Me.lblLessons.TextAlign = System.Drawing.ContentAlignment.TopCenter
         '
         'lnPos2
@@ -837,6 +837,7 @@ Partial Class formLD
         Me.chkChecks.Location = New System.Drawing.Point(210, 198)
         Me.chkChecks.Name = "chkChecks"
         Me.chkChecks.Size = New System.Drawing.Size(200, 20)
+        Me.chkChecks.ForeColor = System.Drawing.Color.Gray
         Me.chkChecks.Text = "Reality checks"
         '
         'frmLeft
@@ -941,7 +942,7 @@ Partial Class formLD
         '
         Me.lblCompare.Location = New System.Drawing.Point(436, 18)
         Me.lblCompare.Name = "lblCompare"
-        Me.lblCompare.Size = New System.Drawing.Size(50, 16)
+        Me.lblCompare.Size = New System.Drawing.Size(56, 16)
         '
         'frmHeader
         '

@@ -136,7 +136,7 @@ Namespace AxMSChart20Lib
                 Largest = Math.Max(Largest, Val(Value))
             Next
             Dim Line As Integer = Font.Height + 2
-            e.Graphics.DrawString(Kind.ToString().Replace("VtChChartType", ""), Font, Pen, 4, 4)
+            e.Graphics.DrawString(Kind.ToString().Replace("VtChChartType", ""), Font, Pen, 4, Height - Line - 4)
             Dim Y As Integer = 4 + Line * 2
             For R As Integer = 1 To Rows
                 e.Graphics.DrawString(Lookup(RowLabels, R), Font, Pen, 4, Y)

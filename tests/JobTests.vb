@@ -348,7 +348,7 @@ Public Class JobTests
         Using H As New Harness(LoadedTimes:=0)
             Assert.Equal("Characters", H.Ctl(Of Label)("lblCharacters").Text)
             Assert.Equal("Lessons", H.Ctl(Of Label)("lblLessons").Text)
-            Assert.Equal(Color.FromName("Black"), H.Form.BackColor)
+            Assert.Equal(Color.FromName("AliceBlue"), H.Form.BackColor)
             Dim Year As TreeNode = H.Ctl(Of TreeView)("trvDreams").Nodes(0)
             Assert.Equal(Format(Now, "yyyy"), Year.Text)
             Assert.Equal(Format(Now, "MM"), Year.Nodes(0).Text)

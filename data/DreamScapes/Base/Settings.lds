@@ -1,1 +1,1 @@
-"Black","LightSteelBlue","White","SteelBlue","SlateGray","RoyalBlue"
+"AliceBlue","SlateGray","MidnightBlue","SteelBlue","LightSteelBlue","RoyalBlue"

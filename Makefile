@@ -2,7 +2,7 @@
 # make start: starts the program on a copy of data/ (journal/, made on the first start).
 OUT = src/bin/Release/net48
 TESTS = tests/bin/Release/net48
-RUNNER = $(HOME)/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
+RUNNER = $(or $(NUGET_PACKAGES),$(HOME)/.nuget/packages)/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
 JOURNAL = journal
 export MONO_IOMAP = all
 # Without a display, run under a virtual one, with a window manager for the window states.

@@ -154,6 +154,13 @@ Public Class Harness
         End Get
     End Property
 
+    ''' <summary>Collects what the agent finishes saying: each line as its bookmark 69 arrives.</summary>
+    Public Function Listen() As List(Of String)
+        Dim Heard As New List(Of String)
+        AddHandler Part(Of AxAgentObjects.AxAgent)("Agent").Bookmark, Sub(S, E) If E.bookmarkID = 69 Then Heard.Add(Said)
+        Return Heard
+    End Function
+
     Public ReadOnly Property Playing As String
         Get
             Return CType(GetGlobal("Merlin"), Object).Animation

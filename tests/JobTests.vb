@@ -302,8 +302,7 @@ Public Class JobTests
         Using H As New Harness()
             Dim Items As Menu.MenuItemCollection = H.Part(Of NotifyIcon)("tskIcon").ContextMenu.MenuItems
             Assert.Equal({"Show", "Play", "Stop", "-", "Exit"}, Items.Cast(Of MenuItem)().Select(Function(I) I.Text))
-            Dim Heard As New List(Of String)
-            AddHandler H.Part(Of AxAgentObjects.AxAgent)("Agent").Bookmark, Sub(S, E) If E.bookmarkID = 69 Then Heard.Add(H.Said)
+            Dim Heard As List(Of String) = H.Listen()
             Clipboard.SetText("Line one." & vbLf & "Line two.")
             Items(1).PerformClick()
             Assert.True(H.Pump(Function() Heard.Count = 2))

@@ -4,13 +4,6 @@ Imports Liquid_Dream_II
 Public Class LucidTests
     Private ReadOnly Y As String = Format(Now, "yyyy"), M As String = Format(Now, "MM"), D As String = Format(Now, "dd")
 
-    ''' <summary>Collects what the agent finished saying: each line as its bookmark 69 arrives.</summary>
-    Private Shared Function Listen(ByVal H As Harness) As List(Of String)
-        Dim Heard As New List(Of String)
-        AddHandler H.Part(Of AxAgentObjects.AxAgent)("Agent").Bookmark, Sub(S, E) If E.bookmarkID = 69 Then Heard.Add(H.Said)
-        Return Heard
-    End Function
-
     <Fact> Public Sub LucidMenuReopensTheLastSubmenu()
         Using H As New Harness()
             H.Run("imgLucid_Click")
@@ -137,7 +130,7 @@ Public Class LucidTests
 
     <Fact> Public Sub ReadingAloud()
         Using H As New Harness()
-            Dim Heard As List(Of String) = Listen(H)
+            Dim Heard As List(Of String) = H.Listen()
             Dim Lines() As String = {"One.", "Two.", "Three.", "Four."}
             H.Ctl(Of RichTextBox)("rtfDreams").Text = Join(Lines, vbLf)
             H.Run("imgPlay_Click")
@@ -164,7 +157,7 @@ Public Class LucidTests
 
     <Fact> Public Sub AgentScripts()
         Using H As New Harness()
-            Dim Heard As List(Of String) = Listen(H)
+            Dim Heard As List(Of String) = H.Listen()
             H.Run("imgSettings_Click")
             H.Ctl(Of ComboBox)("cmbMerlinDo").SelectedItem = "Searching"
             Assert.Equal("Searching", H.Playing)

@@ -249,9 +249,12 @@ Namespace AxAgentObjects
         End Sub
     End Class
 
-    ''' <summary>The character's window: borderless, on top, and it does not take the focus.</summary>
+    ''' <summary>The character's window: borderless, on top, and it does not take the focus. It is
+    ''' dragged with the left mouse button, as the character is.</summary>
     Friend Class AgentWindow
         Inherits Form
+
+        Private Grip As Point
 
         Public Sub New()
             FormBorderStyle = FormBorderStyle.None
@@ -260,6 +263,16 @@ Namespace AxAgentObjects
             TopMost = True
             BackColor = Color.LightYellow
             Size = New Size(220, 110)
+        End Sub
+
+        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            Grip = e.Location
+            MyBase.OnMouseDown(e)
+        End Sub
+
+        Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
+            If e.Button = MouseButtons.Left Then Location = MousePosition - New Size(Grip)
+            MyBase.OnMouseMove(e)
         End Sub
 
         Protected Overrides ReadOnly Property ShowWithoutActivation As Boolean

@@ -70,14 +70,14 @@ Partial Public Class formLD
                     ' numeric suffix until the candidate name is free in the year\month folder.
                     Do Until Dir(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4) & "\" & Mid(CurrDate, 4, 2) & "\" & CurrDream) = ""
                         i = i + 1
-                        CurrDream = PrevDream & " " & i
+                        CurrDream = txtDreamTitle.Text & " " & i
                     Loop
                     ' The new file is written before the old one is killed. If the save throws,
                     ' the old file still exists.
                     rtfDreams.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4) & "\" & Mid(CurrDate, 4, 2) & "\" & CurrDream, RichTextBoxStreamType.PlainText)
                     Kill(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4) & "\" & Mid(CurrDate, 4, 2) & "\" & lblDreamTitle.Text)
+                    txtDreamTitle.Text = CurrDream
                     lblDreamTitle.Text = txtDreamTitle.Text
-                    CurrDream = txtDreamTitle.Text
                     txtDreamTitle.Visible = False
                     Initialize_Dreams()
                 ElseIf SelDir = "Incubation" Or SelDir = "Meditation" Or SelDir = "Checks" Then
@@ -150,11 +150,11 @@ Partial Public Class formLD
         If SelDir = "Dreams" Then
             PrevDream = CurrDream
             CurrDream = txtDreamTitle.Text
-            Do Until Dir(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4) & "\" & Mid(CurrDate, 4, 2) & "\" & CurrDream) = "" : i = i + 1 : CurrDream = PrevDream & " " & i : Loop
+            Do Until Dir(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4) & "\" & Mid(CurrDate, 4, 2) & "\" & CurrDream) = "" : i = i + 1 : CurrDream = txtDreamTitle.Text & " " & i : Loop
             rtfDreams.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4) & "\" & Mid(CurrDate, 4, 2) & "\" & CurrDream, RichTextBoxStreamType.PlainText)
             Kill(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4) & "\" & Mid(CurrDate, 4, 2) & "\" & lblDreamTitle.Text)
+            txtDreamTitle.Text = CurrDream
             lblDreamTitle.Text = txtDreamTitle.Text
-            CurrDream = txtDreamTitle.Text
             txtDreamTitle.Visible = False
             Initialize_Dreams()
         ElseIf SelDir = "Incubation" Or SelDir = "Meditation" Or SelDir = "Checks" Then

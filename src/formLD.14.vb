@@ -295,7 +295,9 @@ Partial Public Class formLD
             CheckTick = I
             FileClose(1)
         End If
-        ' One check is picked at random from index 0 to CheckTick - 1.
+        ' With no check ticked there is nothing to say. Otherwise one is picked at random from
+        ' index 0 to CheckTick - 1.
+        If Checks(0) = "" Then Exit Sub
         Merlin_Load(Dir_LD & "Dreamers\" & LDreamer & "\Lucid\Checks\" & Checks(Int(CheckTick * Rnd())))
     End Sub
     

@@ -173,7 +173,7 @@ Partial Class formLD
         Me.imgMerlinHouse = New System.Windows.Forms.PictureBox()
         Me.lblUser = New System.Windows.Forms.Label()
         Me.frmDreams = New System.Windows.Forms.GroupBox()
-        Me.trvDreams = New System.Windows.Forms.TreeView()
+        Me.trvDreams = New CheckBoxTreeView()
         Me.ln4 = New System.Windows.Forms.Label()
         Me.lblDreamTitle = New System.Windows.Forms.Label()
         Me.txtDreamTitle = New FocusPassingTextBox()

@@ -47,7 +47,7 @@ Public Class JobTests
         End Using
     End Sub
 
-    Private Shared Sub Rename(ByVal H As Harness, ByVal Name As String, ByVal ByEnter As Boolean)
+    Friend Shared Sub Rename(ByVal H As Harness, ByVal Name As String, ByVal ByEnter As Boolean)
         H.Run("lblDreamTitle_Click")
         Dim Box As TextBox = H.Ctl(Of TextBox)("txtDreamTitle")
         Assert.True(Box.Visible)

@@ -64,7 +64,6 @@ Partial Public Class formLD
                     Exit Sub
                 End If
                 If SelDir = "Dreams" Then
-                    PrevDream = CurrDream
                     CurrDream = txtDreamTitle.Text
                     ' Dir returns an empty string when no file matches, so this loop raises the
                     ' numeric suffix until the candidate name is free in the year\month folder.
@@ -148,7 +147,6 @@ Partial Public Class formLD
             Exit Sub
         End If
         If SelDir = "Dreams" Then
-            PrevDream = CurrDream
             CurrDream = txtDreamTitle.Text
             Do Until Dir(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4) & "\" & Mid(CurrDate, 4, 2) & "\" & CurrDream) = "" : i = i + 1 : CurrDream = txtDreamTitle.Text & " " & i : Loop
             rtfDreams.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4) & "\" & Mid(CurrDate, 4, 2) & "\" & CurrDream, RichTextBoxStreamType.PlainText)

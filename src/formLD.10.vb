@@ -12,8 +12,8 @@ Partial Public Class formLD
         MoveLn = True
         ' The marker sitting under this button means the section is already open.
         If lnPos.Left = imgObjects.Left Then Exit Sub
-        ' From here on errors are skipped silently, so a failed save in the compare move still
-        ' removes the node from the tree.
+        ' From here on errors are skipped silently. A failed save in the compare move leaves the
+        ' node in the tree.
         On Error Resume Next
         If SelDir = "Compare" Then
             For I = 0 To trvCompare.GetNodeCount(False) - 1 Step 1
@@ -21,9 +21,12 @@ Partial Public Class formLD
                     rtfSearch.Text = trvCompare.Nodes.Item(I).Text
                     ' The checked node's text becomes both the file name and the file content in
                     ' the dreamer's Objects folder.
+                    Err.Clear()
                     rtfSearch.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\Objects\" & trvCompare.Nodes.Item(I).Text, RichTextBoxStreamType.PlainText)
-                    trvCompare.Nodes.RemoveAt(I)
-                    I = I - 1
+                    If Err.Number = 0 Then
+                        trvCompare.Nodes.RemoveAt(I)
+                        I = I - 1
+                    End If
                 End If
                 If I >= trvCompare.GetNodeCount(False) - 1 Then Exit Sub
             Next
@@ -54,6 +57,7 @@ Partial Public Class formLD
     Private Sub txtDreamTitle_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtDreamTitle.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         Dim i As Integer
+        Dim Title As String
         Select Case KeyAscii
             ' Enter (13) commits the rename. Other keys fall through and are typed normally.
             Case 13
@@ -80,6 +84,11 @@ Partial Public Class formLD
                     txtDreamTitle.Visible = False
                     Initialize_Dreams()
                 ElseIf SelDir = "Incubation" Or SelDir = "Meditation" Or SelDir = "Checks" Then
+                    ' A taken name gets the first free number, as a dream's does, so no other entry
+                    ' is overwritten.
+                    Title = txtDreamTitle.Text
+                    Do Until Dir(Dir_LD & "Dreamers\" & LDreamer & "\Lucid\" & SelDir & "\" & Title) = "" : i = i + 1 : Title = txtDreamTitle.Text & " " & i : Loop
+                    txtDreamTitle.Text = Title
                     rtfSave.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\Lucid\" & SelDir & "\" & txtDreamTitle.Text, RichTextBoxStreamType.PlainText)
                     Kill(Dir_LD & "Dreamers\" & LDreamer & "\Lucid\" & SelDir & "\" & lblDreamTitle.Text)
                     lblDreamTitle.Text = txtDreamTitle.Text
@@ -101,6 +110,9 @@ Partial Public Class formLD
                     Exit Sub
                 ElseIf SelDir = "Lucidity" Then
                     ' Lucidity entries are stored per language, not per dreamer.
+                    Title = txtDreamTitle.Text
+                    Do Until Dir(Dir_LD & "Languages\" & Lang & "\Lucidity\" & Title) = "" : i = i + 1 : Title = txtDreamTitle.Text & " " & i : Loop
+                    txtDreamTitle.Text = Title
                     rtfSave.SaveFile(Dir_LD & "Languages\" & Lang & "\Lucidity\" & txtDreamTitle.Text, RichTextBoxStreamType.PlainText)
                     Kill(Dir_LD & "Languages\" & Lang & "\Lucidity\" & lblDreamTitle.Text)
                     lblDreamTitle.Text = txtDreamTitle.Text
@@ -111,6 +123,9 @@ Partial Public Class formLD
                 Else
                     ' For the remaining sections SelDir doubles as the folder name under the
                     ' dreamer.
+                    Title = txtDreamTitle.Text
+                    Do Until Dir(Dir_LD & "Dreamers\" & LDreamer & "\" & SelDir & "\" & Title) = "" : i = i + 1 : Title = txtDreamTitle.Text & " " & i : Loop
+                    txtDreamTitle.Text = Title
                     rtfSave.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\" & SelDir & "\" & txtDreamTitle.Text, RichTextBoxStreamType.PlainText)
                     Kill(Dir_LD & "Dreamers\" & LDreamer & "\" & SelDir & "\" & lblDreamTitle.Text)
                     lblDreamTitle.Text = txtDreamTitle.Text
@@ -142,6 +157,7 @@ Partial Public Class formLD
     ''' </summary>
     Private Sub txtDreamTitle_Validated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDreamTitle.Validated
         Dim i As Integer
+        Dim Title As String
         If txtDreamTitle.Text = lblDreamTitle.Text Then
             txtDreamTitle.Visible = False
             Exit Sub
@@ -156,6 +172,9 @@ Partial Public Class formLD
             txtDreamTitle.Visible = False
             Initialize_Dreams()
         ElseIf SelDir = "Incubation" Or SelDir = "Meditation" Or SelDir = "Checks" Then
+            Title = txtDreamTitle.Text
+            Do Until Dir(Dir_LD & "Dreamers\" & LDreamer & "\Lucid\" & SelDir & "\" & Title) = "" : i = i + 1 : Title = txtDreamTitle.Text & " " & i : Loop
+            txtDreamTitle.Text = Title
             rtfSave.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\Lucid\" & SelDir & "\" & txtDreamTitle.Text, RichTextBoxStreamType.PlainText)
             Kill(Dir_LD & "Dreamers\" & LDreamer & "\Lucid\" & SelDir & "\" & lblDreamTitle.Text)
             lblDreamTitle.Text = txtDreamTitle.Text
@@ -172,6 +191,9 @@ Partial Public Class formLD
         ElseIf SelDir = "Cycles" Or SelDir = "Lessons" Or SelDir = "Lucidity" Then
             Exit Sub
         Else
+            Title = txtDreamTitle.Text
+            Do Until Dir(Dir_LD & "Dreamers\" & LDreamer & "\" & SelDir & "\" & Title) = "" : i = i + 1 : Title = txtDreamTitle.Text & " " & i : Loop
+            txtDreamTitle.Text = Title
             rtfSave.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\" & SelDir & "\" & txtDreamTitle.Text, RichTextBoxStreamType.PlainText)
             Kill(Dir_LD & "Dreamers\" & LDreamer & "\" & SelDir & "\" & lblDreamTitle.Text)
             lblDreamTitle.Text = txtDreamTitle.Text

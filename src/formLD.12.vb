@@ -86,8 +86,8 @@ Partial Public Class formLD
 
     ''' <summary>
     ''' Asks a Yes/No question. Yes loads the named script from the current language's Merlin folder
-    ''' and plays it from the start in command mode. No leaves the timer stopped, so the script
-    ''' ends.
+    ''' and plays it from the start in command mode: the tick that asked adds one to MerlinTick, so it
+    ''' is set to -1. No leaves the timer stopped, so the script ends.
     ''' </summary>
     Private Function Merlin_Ask(ByVal Quest, ByVal Res)
         tmrMerlin.Enabled = False
@@ -97,7 +97,7 @@ Partial Public Class formLD
             Merlin.Play("Pleased")
             rtfMerlin.Tag = "cim"
             rtfMerlin.LoadFile(Dir_LD & "Languages\" & Lang & "\Merlin\" & Res, RichTextBoxStreamType.PlainText)
-            MerlinTick = 0
+            MerlinTick = -1
             tmrMerlin.Enabled = True
         Else
             Merlin.Play("Sad")
@@ -272,7 +272,9 @@ Partial Public Class formLD
         Dim objAgentIn As IDataObject
         objAgentIn = Clipboard.GetDataObject()
         If objAgentIn.GetDataPresent(DataFormats.Text) Then
+            ' A stopped speech raises no bookmark 69, so Speaking is cleared here.
             Merlin.StopAll()
+            Speaking = False
             rtfMerlin.Tag = ""
             rtfMerlin.Text = objAgentIn.GetData(DataFormats.Text)
             MerlinTick = 0
@@ -420,6 +422,7 @@ Partial Public Class formLD
         ' The dialog is drawn 0.1 less opaque than the main window.
         Ask.Opacity = Me.Opacity - 0.1
         Ask.ShowDialog()
+        Ask.Dispose()
     End Function
 
     Private Sub frmHeader_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles frmHeader.Enter

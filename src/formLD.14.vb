@@ -12,13 +12,16 @@ Partial Public Class formLD
 
         Dim Xx As Integer
         On Error Resume Next
-        For Xx = 1 To 80
-            ' Each tick scatters random characters over the panel as decoration: codes 33 to 126
-            ' in the first colour and 161 to 254 in the second.
-            frmCompare.CreateGraphics.DrawString(Chr(Int(Rnd() * 94) + 33), New Font("ISOCP", 12), New SolidBrush(ScapeCN), Rnd() * frmCompare.Width, Rnd() * frmCompare.Height)
-            frmCompare.CreateGraphics.DrawString(Chr(Int(Rnd() * 94) + 161), New Font("ISOCP", 10, FontStyle.Bold), New SolidBrush(ScapeCBG), Rnd() * frmCompare.Width, Rnd() * frmCompare.Height)
-            frmCompare.CreateGraphics.DrawString(Chr(Int(Rnd() * 94) + 161), New Font("ISOCP", 10, FontStyle.Bold), New SolidBrush(ScapeCBG), Rnd() * frmCompare.Width, Rnd() * frmCompare.Height)
-        Next Xx
+        ' One surface, font and brush of each kind serve the whole tick and are released after it.
+        Using Surface As Graphics = frmCompare.CreateGraphics, Font1 As New Font("ISOCP", 12), Font2 As New Font("ISOCP", 10, FontStyle.Bold), Brush1 As New SolidBrush(ScapeCN), Brush2 As New SolidBrush(ScapeCBG)
+            For Xx = 1 To 80
+                ' Each tick scatters random characters over the panel as decoration: codes 33 to 126
+                ' in the first colour and 161 to 254 in the second.
+                Surface.DrawString(Chr(Int(Rnd() * 94) + 33), Font1, Brush1, Rnd() * frmCompare.Width, Rnd() * frmCompare.Height)
+                Surface.DrawString(Chr(Int(Rnd() * 94) + 161), Font2, Brush2, Rnd() * frmCompare.Width, Rnd() * frmCompare.Height)
+                Surface.DrawString(Chr(Int(Rnd() * 94) + 161), Font2, Brush2, Rnd() * frmCompare.Width, Rnd() * frmCompare.Height)
+            Next Xx
+        End Using
 
         ' The compare runs as a state machine, one step per tick, so the form stays responsive.
         ' State 0 collects words, 1 removes duplicates and totals them, 2 scores one month folder
@@ -39,13 +42,16 @@ Partial Public Class formLD
                 rtfSearch.SelectedText <> Chr(92) And _
                 rtfSearch.SelectedText <> Chr(13) And _
                 rtfSearch.SelectedText <> Chr(10) And _
-                rtfSearch.SelectedText <> Chr(13) & Chr(10) Then
-                ' A word ends at any of the separators above. Only words of at least three
-                ' characters are kept.
+                rtfSearch.SelectedText <> Chr(13) & Chr(10) And _
+                rtfSearch.SelectedText <> "" Then
+                ' A word ends at any of the separators above, or at the end of the text. Only words
+                ' of at least three characters are kept.
                 TWord += rtfSearch.SelectedText
             Else
                 If Len(TWord) >= 3 Then
-                frmCompare.CreateGraphics.DrawString(TWord, New Font("ISOCP", 16, FontStyle.Bold), New SolidBrush(ScapeCH), Rnd() * frmCompare.Width, Rnd() * frmCompare.Height)
+                    Using Surface As Graphics = frmCompare.CreateGraphics, Font1 As New Font("ISOCP", 16, FontStyle.Bold), Brush1 As New SolidBrush(ScapeCH)
+                        Surface.DrawString(TWord, Font1, Brush1, Rnd() * frmCompare.Width, Rnd() * frmCompare.Height)
+                    End Using
                     trvCompare.Nodes.Add(TWord)
                 End If
                 TWord = ""
@@ -79,6 +85,8 @@ Partial Public Class formLD
             For Xx = 0 To trvCompare.GetNodeCount(0) - 1
                 CPercent += Len(trvCompare.Nodes(Xx).Text)
             Next
+            ' With no word kept every dream scores 0, and a total of 1 keeps the division defined.
+            If CPercent = 0 Then CPercent = 1
             ComparePos = 2
             ' This zero-width first column holds the padded percentage as the item text, which is
             ' the sort key.
@@ -107,9 +115,11 @@ Partial Public Class formLD
                                 ' The draw can only happen for the first five words, since the
                                 ' random value is 0 to 4.
                                 If Int(Rnd() * 5) = F Then
-                                    frmCompare.CreateGraphics.DrawString(Ldata, New Font("ISOCP", 14, FontStyle.Bold), New SolidBrush(ScapeCH), Rnd() * frmCompare.Width, Rnd() * frmCompare.Height)
+                                    Using Surface As Graphics = frmCompare.CreateGraphics, Font1 As New Font("ISOCP", 14, FontStyle.Bold), Font2 As New Font("ISOCP", 9), Brush1 As New SolidBrush(ScapeCH)
+                                        Surface.DrawString(Ldata, Font1, Brush1, Rnd() * frmCompare.Width, Rnd() * frmCompare.Height)
 
-                                    frmCompare.CreateGraphics.DrawString(rtfSearch.Text, New Font("ISOCP", 9), New SolidBrush(ScapeCH), Rnd() * frmCompare.Width, Rnd() * frmCompare.Height)
+                                        Surface.DrawString(rtfSearch.Text, Font2, Brush1, Rnd() * frmCompare.Width, Rnd() * frmCompare.Height)
+                                    End Using
                                 End If
                             End If
                         Next

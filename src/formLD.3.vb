@@ -38,8 +38,10 @@ Partial Public Class formLD
         ' Only text is read aloud. Any other clipboard format leaves the current reading
         ' untouched.
         If CB.GetDataPresent(DataFormats.Text) Then
-            ' Stop any speech in progress so the new text does not queue behind it.
+            ' Stop any speech in progress so the new text does not queue behind it. A stopped
+            ' speech raises no bookmark 69, so Speaking is cleared here.
             Merlin.StopAll()
+            Speaking = False
 
             Me.rtfMerlin.Tag = ""
             Me.rtfMerlin.Text = CB.GetData(DataFormats.Text)
@@ -95,7 +97,7 @@ Partial Public Class formLD
 
         ' Initialize
 		SelDir = "Dreams"
-		LDate = CDate(Format(Now, "dd/MM/yy"))
+		LDate = Today
 		CurrDate = Format(Now, "dd/MM/yyyy")
 		lnPos.Left = imgDreams.Left
 		Initialize_Language()

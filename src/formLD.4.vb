@@ -40,8 +40,10 @@ Partial Public Class formLD
 
 		Ldata = Dir$(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\", FileAttribute.Directory)
 
+		' With the Directory attribute Dir also returns plain files, and on Windows "." and "..";
+		' only folders are years and months.
 		Do While Ldata <> ""
-			lstSort.Items.Add(Ldata)
+			If Mid(Ldata, 1, 1) <> "." And (GetAttr(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Ldata) And FileAttribute.Directory) <> 0 Then lstSort.Items.Add(Ldata)
 			Ldata = Dir$()
 		Loop
 
@@ -55,7 +57,7 @@ Partial Public Class formLD
 			I = 0
 			lstSort.Items.Clear()
 			Do While Ldata <> ""
-				lstSort.Items.Add(Ldata)
+				If Mid(Ldata, 1, 1) <> "." And (GetAttr(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Years(J, 0) & "\" & Ldata) And FileAttribute.Directory) <> 0 Then lstSort.Items.Add(Ldata)
 				Ldata = Dir$()
 			Loop
 			For I = 0 To lstSort.Items.Count - 1
@@ -86,8 +88,7 @@ Partial Public Class formLD
 						CurrentYear = True
 						If Years(I, J) = Mid(CurrDate, 4, 2) Then
 							' CurrentMonth is only set when the month folder lists at least one
-							' file. An empty current-month folder leads to another MkDir on that
-							' path.
+							' file. An empty current-month folder gets the starter entry below.
 							CurrentMonth = True
 							trvDreams.Nodes(I).LastNode.LastNode.EnsureVisible()
 							If CurrDream = Ldata Then
@@ -114,14 +115,17 @@ Partial Public Class formLD
 
 		Initialization = False
 
-		If CurrentYear <> True Then MkDir(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4))
+		' A year or month folder may exist and hold no dream yet, so each is made only when missing.
+		If CurrentYear <> True And Dir(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4), FileAttribute.Directory) = "" Then MkDir(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4))
 		If CurrentMonth <> True Then
-			MkDir(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4) & "\" & Mid(CurrDate, 4, 2))
+			If Dir(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4) & "\" & Mid(CurrDate, 4, 2), FileAttribute.Directory) = "" Then MkDir(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4) & "\" & Mid(CurrDate, 4, 2))
 			Dim LTemp As String = Dir_LD & "Languages\" & Lang & "\00  Liquid Dream"
 			FileCopy(LTemp, Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4) & "\" & Mid(CurrDate, 4, 2) & "\00  Liquid Dream")
 			' The month folder now holds a starter entry, so the repeat scan sets CurrentMonth and
-			' does not come back here. It sets Initialization again and resets the tree.
+			' does not come back here. It sets Initialization again, resets the tree and selects the
+			' dream, so this call has nothing left to do.
 			Initialize_Dreams() 'just reinitialize, since the date is correct and it will fall through here the first time.
+			Exit Function
 		End If
 
 		If Not DisplayAdvise Then
@@ -162,7 +166,7 @@ Partial Public Class formLD
         Ldata = Dir$(Dir_LD & "Dreamers\" & LDreamer & "\Lucid\Cycles\", FileAttribute.Directory)
 
         Do While Ldata <> ""
-            lstSort.Items.Add(Ldata)
+            If Mid(Ldata, 1, 1) <> "." And (GetAttr(Dir_LD & "Dreamers\" & LDreamer & "\Lucid\Cycles\" & Ldata) And FileAttribute.Directory) <> 0 Then lstSort.Items.Add(Ldata)
             Ldata = Dir$()
         Loop
         For I = 0 To lstSort.Items.Count - 1
@@ -200,7 +204,8 @@ Partial Public Class formLD
 
         Initialization = False
 
-        If CurrentYear <> True Then MkDir(Dir_LD & "Dreamers\" & LDreamer & "\Lucid\Cycles\" & Mid(CurrDate, 7, 4))
+        ' The year folder may exist and hold no month yet, so it is made only when missing.
+        If CurrentYear <> True And Dir(Dir_LD & "Dreamers\" & LDreamer & "\Lucid\Cycles\" & Mid(CurrDate, 7, 4), FileAttribute.Directory) = "" Then MkDir(Dir_LD & "Dreamers\" & LDreamer & "\Lucid\Cycles\" & Mid(CurrDate, 7, 4))
         If Not DisplayAdvise Then
             Dim HFile As Integer = 1
             ' The month is padded to two digits, so "3" becomes "03". That matches the file-name

@@ -31,6 +31,7 @@ Partial Public Class formLD
         lstCycles.Columns.Add(lREM & "8", 50, HorizontalAlignment.Center)
         lstCycles.Columns.Add(lWake, 50, HorizontalAlignment.Center)
 
+        lstCyclesData.Columns.Clear()
         lstCyclesData.Columns.Add(lDay, 50, HorizontalAlignment.Center)
         lstCyclesData.Columns.Add(lSleep, 50, HorizontalAlignment.Center)
         lstCyclesData.Columns.Add(lREM & "1", 50, HorizontalAlignment.Center)
@@ -237,8 +238,9 @@ Partial Public Class formLD
         lstSort.Items.Clear()
         Ldata = Dir$(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\", FileAttribute.Directory)
 
+        ' Plain files, and on Windows "." and "..", come with the folders; only folders are kept.
         Do While Ldata <> ""
-            lstSort.Items.Add(Ldata)
+            If Mid(Ldata, 1, 1) <> "." And (GetAttr(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Ldata) And FileAttribute.Directory) <> 0 Then lstSort.Items.Add(Ldata)
             Ldata = Dir()
         Loop
 
@@ -262,7 +264,7 @@ Partial Public Class formLD
             lstSort.Items.Clear()
 
             Do While Ldata <> ""
-                lstSort.Items.Add(Ldata)
+                If Mid(Ldata, 1, 1) <> "." And (GetAttr(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Years(J, 0) & "\" & Ldata) And FileAttribute.Directory) <> 0 Then lstSort.Items.Add(Ldata)
                 Ldata = Dir()
             Loop
 
@@ -299,8 +301,8 @@ Partial Public Class formLD
             I = I + 1
         Loop
 
-        'If current year and month wasn't found by now, go to last lesson.
-        If nodeCurrYear = False Then
+        'If current year and month wasn't found by now, go to last lesson, when there is one.
+        If nodeCurrYear = False And I > 0 And J > 1 Then
             Comprehend_Lessons(Years(I - 1, 0), Years(I - 1, J - 1))
         End If
         trvDreams.EndUpdate()
@@ -320,10 +322,9 @@ Partial Public Class formLD
             ' Each dream file is read as plain text, so only its characters are searched.
             rtfSearch.LoadFile(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & LY & "\" & LM & "\" & Ldata, RichTextBoxStreamType.PlainText)
             pntFind = 0
-            ' Find returns -1 when the marker is absent. A match at position 0 is also passed
-            ' over, and files without a match get no row.
+            ' Find returns -1 when the marker is absent, and files without a match get no row.
             pntFind = rtfSearch.Find(lLesson)
-            If pntFind >= 1 Then
+            If pntFind >= 0 Then
                 ' The lesson runs from 8 characters past the match to the end of the text. In a
                 ' 100-character text with the match at 40, the start is 48 and the length is 52.
                 rtfSearch.SelectionStart = pntFind + 8

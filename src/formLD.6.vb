@@ -191,12 +191,18 @@ Partial Public Class formLD
         ' afterwards does not undo the sort.
         trvDreams.Sorted = True
 
-        ' Default First Node Selection
-        trvDreams.Nodes(0).BackColor = ScapeCH
-        trvDreams.Nodes(0).ForeColor = ScapeCBG
-        rtfDreams.LoadFile(Dir_LD & "Languages\" & Lang & "\Lucidity\" & trvDreams.Nodes(0).Text, RichTextBoxStreamType.PlainText)
-        rtfSave.Text = rtfDreams.Text
-        lblDreamTitle.Text = trvDreams.Nodes(0).Text
+        ' Default First Node Selection. A language without lessons gives an empty editor and title.
+        If trvDreams.GetNodeCount(False) > 0 Then
+            trvDreams.Nodes(0).BackColor = ScapeCH
+            trvDreams.Nodes(0).ForeColor = ScapeCBG
+            rtfDreams.LoadFile(Dir_LD & "Languages\" & Lang & "\Lucidity\" & trvDreams.Nodes(0).Text, RichTextBoxStreamType.PlainText)
+            rtfSave.Text = rtfDreams.Text
+            lblDreamTitle.Text = trvDreams.Nodes(0).Text
+        Else
+            rtfDreams.Text = ""
+            rtfSave.Text = ""
+            lblDreamTitle.Text = ""
+        End If
         trvDreams.Sorted = False
 
         trvDreams.EndUpdate()
@@ -209,8 +215,9 @@ Partial Public Class formLD
         On Error Resume Next
         Dim LRenamed As Integer = 0
 
-        ' The renamed entry is assumed to keep its index once the folder is listed again. If
-        ' no node is selected, the error is skipped and LRenamed stays 0.
+        ' The renamed entry is found by its new name, the title, as the folder is listed again;
+        ' failing that it keeps its index. If no node is selected, the error is skipped and
+        ' LRenamed stays 0.
         If Renaming = True Then LRenamed = trvDreams.SelectedNode.Index
 
         Initialization = True
@@ -231,6 +238,7 @@ Partial Public Class formLD
         While Ldata <> ""
             ' Dir() with no arguments continues the last Dir search. Any other Dir call inside
             ' this loop would restart the search and lose the listing.
+            If Renaming = True And Ldata = lblDreamTitle.Text Then LRenamed = trvDreams.GetNodeCount(False)
             trvDreams.Nodes.Add(Ldata)
             Ldata = Dir()
         End While
@@ -279,6 +287,7 @@ Partial Public Class formLD
         End If
         Ldata = Dir(Dir_LD + "Dreamers\" & LDreamer & "\Lucid\Meditation\*.*")
         While Ldata <> ""
+            If Renaming = True And Ldata = lblDreamTitle.Text Then LRenamed = trvDreams.GetNodeCount(False)
             trvDreams.Nodes.Add(Ldata)
             Ldata = Dir()
         End While
@@ -324,17 +333,22 @@ Partial Public Class formLD
         Ldata = Dir(Dir_LD + "Dreamers\" & LDreamer & "\Lucid\Checks\*.*")
         While Ldata <> ""
             If Ldata <> "Checks.ldf" Then
+                If Renaming = True And Ldata = lblDreamTitle.Text Then LRenamed = I
                 trvDreams.Nodes.Add(Ldata)
                 ' Checks.ldf is reopened and scanned in full for every entry. A node is ticked
                 ' only when a field in it matches the file name exactly, extension included.
-                FileOpen(1, Dir_LD & "Dreamers\" & LDreamer & "\Lucid\Checks\Checks.ldf", OpenMode.Input)
-                While EOF(1) = False
-                    Input(1, Ldata2)
-                    If Ldata2 = Ldata Then
-                        trvDreams.Nodes(I).Checked = True
-                    End If
-                End While
-                FileClose(1)
+                ' Without the file no node is ticked: a failed open would leave EOF raising an
+                ' error that Resume Next steps over into the loop, for ever.
+                If FileIO.FileSystem.FileExists(Dir_LD & "Dreamers\" & LDreamer & "\Lucid\Checks\Checks.ldf") Then
+                    FileOpen(1, Dir_LD & "Dreamers\" & LDreamer & "\Lucid\Checks\Checks.ldf", OpenMode.Input)
+                    While EOF(1) = False
+                        Input(1, Ldata2)
+                        If Ldata2 = Ldata Then
+                            trvDreams.Nodes(I).Checked = True
+                        End If
+                    End While
+                    FileClose(1)
+                End If
                 I = I + 1
             End If
             Ldata = Dir()

@@ -6,6 +6,7 @@ Partial Public Class formLD
         ' when something is pending.
         Dim Saved As Boolean
         Saved = True
+        Dim Shown As Boolean
         'Save Current Changes
         If lblSave.Font.Bold = Saved Then
             'Ask to save dream changes
@@ -18,7 +19,8 @@ Partial Public Class formLD
                 Exit Sub
             End If
         End If
-        'Unload Merlin
+        'Unload Merlin, keeping whether he was shown for the next start
+        Shown = Merlin.Visible
         Call Merlin.Hide()
         ' End below stops the process without the form's normal closing, so the tray icon is
         ' hidden here so it does not linger in the notification area.
@@ -34,7 +36,7 @@ Partial Public Class formLD
         Write(1, DreamScape)
         Write(1, Merlin.Left)
         Write(1, Merlin.Top)
-        Write(1, Merlin.Visible)
+        Write(1, Shown)
         Write(1, MeLeft)
         Write(1, MeTop)
         Write(1, MeWidth)
@@ -105,13 +107,14 @@ Partial Public Class formLD
         End If
     End Sub
     ''' <summary>
-    ''' Loads a script as plain text and restarts the reading timer at tick 0; errors are skipped,
-    ''' and the timer is started either way.
+    ''' Loads a script as plain text and restarts the reading timer at tick 0. A script that cannot
+    ''' be read starts nothing, so the last one is not read again in its place.
     ''' </summary>
     Private Function Merlin_Load(ByVal Path As String) As Object
         'Merlin_ReadTheCycle
         On Error Resume Next
         rtfMerlin.LoadFile(Path, RichTextBoxStreamType.PlainText)
+        If Err.Number <> 0 Then Exit Function
         rtfMerlin.Tag = "cim"
         MerlinTick = 0
         tmrMerlin.Enabled = True
@@ -186,6 +189,7 @@ Partial Public Class formLD
         Dim Saved As Boolean
         Saved = True
         Dim NDreamer As String
+        Dim NFolder, NFile As String
         Dim IExists As Boolean
         Dim Counter As Integer
         On Error Resume Next
@@ -369,23 +373,30 @@ Partial Public Class formLD
 
             trvDreams.EndUpdate()
 
+            ' The new file takes the first free name, "New X", then "New X 1" and so on, as a new
+            ' dream does, so no saved file is emptied. Lucid files lie under Lucid.
+            NFolder = Dir_LD & "Dreamers\" & LDreamer & "\" & SelDir & "\"
+            If SelDir = "Incubation" Or SelDir = "Meditation" Or SelDir = "Checks" Then NFolder = Dir_LD & "Dreamers\" & LDreamer & "\Lucid\" & SelDir & "\"
+            NFile = "New " & SelDir
+            Counter = 0
+            While Dir(NFolder & NFile) <> ""
+                Counter += 1
+                NFile = "New " & SelDir & " " & Counter
+            End While
+
             'Add a new node for the new file
-            trvDreams.Nodes.Add("New " & SelDir)
+            trvDreams.Nodes.Add(NFile)
 
             trvDreams.Nodes(trvDreams.GetNodeCount(False) - 1).BackColor = ScapeCH
             trvDreams.Nodes(trvDreams.GetNodeCount(False) - 1).ForeColor = ScapeCBG
 
 
-            lblDreamTitle.Text = "New " & SelDir
+            lblDreamTitle.Text = NFile
             rtfSave.Clear()
             rtfDreams.Clear()
 
             'New Lucid File
-            If SelDir = "Incubation" Or SelDir = "Meditation" Or SelDir = "Checks" Then
-                rtfDreams.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\Lucid\" & SelDir & "\New " & SelDir, RichTextBoxStreamType.PlainText)
-            Else
-                rtfDreams.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\" & SelDir & "\New " & SelDir, RichTextBoxStreamType.PlainText)
-            End If
+            rtfDreams.SaveFile(NFolder & NFile, RichTextBoxStreamType.PlainText)
         End If
 
     End Sub

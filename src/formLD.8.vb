@@ -251,7 +251,8 @@ Partial Public Class formLD
             Me.rtfDreams.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\" + SelDir & "\" & Me.lblDreamTitle.Text, RichTextBoxStreamType.PlainText)
         End If
         ' A bold Save label marks unsaved changes, and the section switches read it to decide
-        ' whether to ask. Copying lblNew's font clears it.
+        ' whether to ask. Copying lblNew's font clears it, once the save went through.
+        If Err.Number <> 0 Then Exit Sub
         Me.rtfSave.Text = Me.rtfDreams.Text
         Me.lblSave.Font = Me.lblNew.Font 'turns bold name off
     End Sub

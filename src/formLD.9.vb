@@ -30,6 +30,7 @@ Partial Public Class formLD
         If SelDir = "Dreams" Then
             'Reset Other Tree View Nodes
             For X = 0 To trvDreams.GetNodeCount(False) - 1
+                trvDreams.Nodes(X).BackColor = ScapeCBG : trvDreams.Nodes(X).ForeColor = ScapeCH
                 For Y = 0 To trvDreams.Nodes(X).GetNodeCount(False) - 1
                     For YY = 0 To trvDreams.Nodes(X).Nodes(Y).GetNodeCount(False) - 1
                         trvDreams.Nodes(X).Nodes(Y).Nodes(YY).BackColor = ScapeCBG
@@ -255,9 +256,12 @@ Partial Public Class formLD
                 If trvCompare.Nodes(I).Checked = AnsComp Then
                     rtfSearch.Text = trvCompare.Nodes(I).Text
                     ' The file is named after the node text and also contains only that text.
+                    Err.Clear()
                     rtfSearch.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\Characters\" & trvCompare.Nodes(I).Text, System.Windows.Forms.RichTextBoxStreamType.PlainText)
-                    trvCompare.Nodes.RemoveAt(I)
-                    I = I - 1
+                    If Err.Number = 0 Then
+                        trvCompare.Nodes.RemoveAt(I)
+                        I = I - 1
+                    End If
                 End If
                 ' The For bound was fixed when the loop began. This check against the live,
                 ' shrinking count is what ends the loop.
@@ -303,9 +307,12 @@ Partial Public Class formLD
             For I = 0 To trvCompare.GetNodeCount(False) - 1
                 If trvCompare.Nodes(I).Checked = AnsComp Then
                     rtfSearch.Text = trvCompare.Nodes(I).Text
+                    Err.Clear()
                     rtfSearch.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\Themes\" & trvCompare.Nodes(I).Text, System.Windows.Forms.RichTextBoxStreamType.PlainText)
-                    trvCompare.Nodes.RemoveAt(I)
-                    I = I - 1
+                    If Err.Number = 0 Then
+                        trvCompare.Nodes.RemoveAt(I)
+                        I = I - 1
+                    End If
                 End If
                 If I >= trvCompare.GetNodeCount(False) - 1 Then
                     Exit Sub
@@ -348,9 +355,12 @@ Partial Public Class formLD
             For I = 0 To trvCompare.GetNodeCount(False) - 1
                 If trvCompare.Nodes(I).Checked = AnsComp Then
                     rtfSearch.Text = trvCompare.Nodes(I).Text
+                    Err.Clear()
                     rtfSearch.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\Anchors\" & trvCompare.Nodes(I).Text, System.Windows.Forms.RichTextBoxStreamType.PlainText)
-                    trvCompare.Nodes.RemoveAt(I)
-                    I = I - 1
+                    If Err.Number = 0 Then
+                        trvCompare.Nodes.RemoveAt(I)
+                        I = I - 1
+                    End If
                 End If
                 If I >= trvCompare.GetNodeCount(False) - 1 Then
                     Exit Sub
@@ -392,9 +402,12 @@ Partial Public Class formLD
             For I = 0 To trvCompare.GetNodeCount(False) - 1
                 If trvCompare.Nodes(I).Checked = AnsComp Then
                     rtfSearch.Text = trvCompare.Nodes(I).Text
+                    Err.Clear()
                     rtfSearch.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\Locations\" & trvCompare.Nodes(I).Text, System.Windows.Forms.RichTextBoxStreamType.PlainText)
-                    trvCompare.Nodes.RemoveAt(I)
-                    I = I - 1
+                    If Err.Number = 0 Then
+                        trvCompare.Nodes.RemoveAt(I)
+                        I = I - 1
+                    End If
                 End If
                 If I >= trvCompare.GetNodeCount(False) - 1 Then
                     Exit Sub

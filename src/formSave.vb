@@ -87,12 +87,15 @@ Public Class formSave
         Dim XX As Single = eventArgs.X
         Dim YY As Single = eventArgs.Y
         Me.Cursor = Cursors.Default
-        ' The label holds the mouse capture during MouseMove, so it must be released before the
-        ' window can take over the drag.
-        ReleaseCapture()
-        ' WM_NCLBUTTONDOWN (&HA1) with HTCAPTION (2) tells Windows the caption was pressed, so the
-        ' form follows the mouse as if dragged by a title bar.
-        SendMessage(Me.Handle.ToInt32, &HA1, 2, 0)
+        ' The form is dragged only while the left button is held.
+        If Button = 1 Then
+            ' The label holds the mouse capture during MouseMove, so it must be released before the
+            ' window can take over the drag.
+            ReleaseCapture()
+            ' WM_NCLBUTTONDOWN (&HA1) with HTCAPTION (2) tells Windows the caption was pressed, so the
+            ' form follows the mouse as if dragged by a title bar.
+            SendMessage(Me.Handle.ToInt32, &HA1, 2, 0)
+        End If
     End Sub
     Private Sub formSave_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub

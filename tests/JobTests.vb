@@ -28,6 +28,10 @@ Public Class JobTests
             H.Ctl(Of TreeView)("trvDreams").SelectedNode = H.Node(Y, M, "00  Liquid Dream")
             H.Ctl(Of TreeView)("trvDreams").SelectedNode = H.Node(Y, M, D & "  Untitled")
             Assert.Equal("I was flying over the sea.", Dream.Text)
+            Directory.Delete(Path.Combine(H.Dreamer, "Dreams", Y, M), True)
+            Dream.AppendText(" Then I woke.")
+            H.Run("imgSave_Click")
+            Assert.True(H.Ctl(Of Label)("lblSave").Font.Bold)
         End Using
     End Sub
 
@@ -73,10 +77,17 @@ Public Class JobTests
             Assert.False(H.Exists("Characters", "Characters"))
             Assert.True(H.Exists("Characters", "Merlin"))
             Assert.Equal("Merlin", Harness.GetGlobal("CurrCharacter"))
+            H.Run("imgNew_Click")
+            Rename(H, "Merlin", True)
+            Assert.Equal({"Merlin", "Merlin 1"}, H.Names())
+            Assert.NotEqual("", H.Read("Characters", "Merlin"))
             H.Run("imgLucid_Click")
-            Rename(H, "Being lucid", True)
-            Assert.True(File.Exists(Path.Combine(H.Dir, "Languages", "English", "Lucidity", "Being lucid")))
-            Assert.False(File.Exists(Path.Combine(H.Dir, "Languages", "English", "Lucidity", "Dream recall")))
+            Dim Lessons As String = Path.Combine(H.Dir, "Languages", "English", "Lucidity")
+            Dim Lucid As String = File.ReadAllText(Path.Combine(Lessons, "Lucid dreams"))
+            Rename(H, "Lucid dreams", True)
+            Assert.True(File.Exists(Path.Combine(Lessons, "Lucid dreams 1")))
+            Assert.False(File.Exists(Path.Combine(Lessons, "Dream recall")))
+            Assert.Equal(Lucid, File.ReadAllText(Path.Combine(Lessons, "Lucid dreams")))
         End Using
     End Sub
 
@@ -91,6 +102,10 @@ Public Class JobTests
             Assert.Equal(2, H.Asked)
             Assert.False(H.Exists("Dreams", Y, M, D & "  Untitled"))
             Assert.Equal({"00  Liquid Dream"}, H.Names(H.Node(Y, M)))
+            H.Answer("Yes")
+            H.Run("imgDelete_Click")
+            Assert.Equal({"00  Liquid Dream"}, H.Names(H.Node(Y, M)))
+            Assert.StartsWith("Welcome", H.Ctl(Of RichTextBox)("rtfDreams").Text)
         End Using
     End Sub
 
@@ -105,6 +120,9 @@ Public Class JobTests
                 Assert.Equal({Kind, "New " & Kind}, H.Names())
                 H.Ctl(Of RichTextBox)("rtfDreams").AppendText("Seen in " & Kind)
                 H.Run("imgSave_Click")
+                Assert.Equal("Seen in " & Kind, H.Read(Kind, "New " & Kind).TrimEnd())
+                H.Run("imgNew_Click")
+                Assert.Equal({Kind, "New " & Kind, "New " & Kind & " 1"}, H.Names())
                 Assert.Equal("Seen in " & Kind, H.Read(Kind, "New " & Kind).TrimEnd())
             Next
             H.Run("imgCharacters_Click")
@@ -198,6 +216,10 @@ Public Class JobTests
             Assert.Equal("1 Dream Found", H.Ctl(Of ComboBox)("cmbSearch").Text)
             H.Ctl(Of ComboBox)("cmbGraph").SelectedIndex = 4
             Assert.Equal(MSChart20Lib.VtChChartType.VtChChartType3dBar, Chart.chartType)
+            H.Run("imgLucid_Click")
+            H.Run("imgCycles_Click")
+            H.Run("imgGraph_Click")
+            Assert.Equal(1, Chart.ColumnCount)
         End Using
     End Sub
 
@@ -312,11 +334,17 @@ Public Class JobTests
             Assert.False(H.Part(Of Timer)("tmrMerlin").Enabled)
             Assert.Equal("RestPose", H.Playing)
             H.Run("imgMerlinHouse_Click")
-            Clipboard.SetText("Once more.")
             Dim Window As Form = Application.OpenForms.Cast(Of Form)().First(Function(F) F.Name = "Merlin")
-            Harness.Invoke(Window, "OnDoubleClick", EventArgs.Empty)
-            Assert.True(H.Pump(Function() Heard.Count = 3))
-            Assert.Equal("Once more.", Heard(2))
+            For Each Again As Action In {Sub() Items(1).PerformClick(), Sub() Harness.Invoke(Window, "OnDoubleClick", EventArgs.Empty)}
+                Clipboard.SetText(StrDup(100, "a"))
+                Items(1).PerformClick()
+                Assert.True(H.Pump(Function() Harness.GetGlobal("Speaking")))
+                Dim Count As Integer = Heard.Count
+                Clipboard.SetText("Once more.")
+                Again()
+                Assert.True(H.Pump(Function() Heard.Count > Count))
+                Assert.Equal("Once more.", Heard.Last())
+            Next
             H.Form.WindowState = FormWindowState.Minimized
             Items(0).PerformClick()
             Assert.Equal(FormWindowState.Normal, H.Form.WindowState)

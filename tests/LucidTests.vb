@@ -27,6 +27,11 @@ Public Class LucidTests
             Assert.StartsWith("A reality check is", H.Ctl(Of RichTextBox)("rtfDreams").Text)
             Assert.False(H.Ctl(Of PictureBox)("imgNew").Enabled)
         End Using
+        Using H As New Harness(Setup:=Sub(S) Directory.Delete(Path.Combine(S.Dir, "Languages", "English", "Lucidity"), True))
+            H.Run("imgLucid_Click")
+            Assert.Empty(H.Names())
+            Assert.Equal("", H.Ctl(Of Label)("lblDreamTitle").Text)
+        End Using
     End Sub
 
     <Fact> Public Sub RealityChecks()
@@ -45,6 +50,14 @@ Public Class LucidTests
             Assert.Equal(1000, H.Part(Of Timer)("tmrChecks").Interval)
             Assert.True(H.Pump(Function() H.Said = "Look at your hands."))
         End Using
+        Using H As New Harness(Setup:=Sub(S)
+                                          S.Write("TALK Look at your hands.", "Lucid", "Checks", "Hands")
+                                          File.Delete(Path.Combine(S.Dreamer, "Lucid", "Checks", "Checks.ldf"))
+                                      End Sub)
+            H.Run("imgLucid_Click")
+            H.Run("imgChecks_Click")
+            Assert.Equal({"Hands"}, H.Names())
+        End Using
     End Sub
 
     <Fact> Public Sub IncubationAndMeditationScripts()
@@ -62,16 +75,24 @@ Public Class LucidTests
                 Assert.Equal("TALK Fly tonight.", H.Read("Lucid", Kind, "Flying").TrimEnd())
                 H.Run("imgNew_Click")
                 Assert.Equal({"Flying", "New " & Kind}, H.Names())
+                JobTests.Rename(H, "Flying", True)
+                Assert.Equal({"Flying", "Flying 1"}, H.Names())
+                Assert.Equal("TALK Fly tonight.", H.Read("Lucid", Kind, "Flying").TrimEnd())
+                JobTests.Rename(H, "Awake", True)
+                Assert.Equal("Awake", H.Ctl(Of Label)("lblDreamTitle").Text)
                 H.Answer("Yes")
                 H.Run("imgDelete_Click")
-                Assert.False(H.Exists("Lucid", Kind, "New " & Kind))
+                Assert.False(H.Exists("Lucid", Kind, "Awake"))
                 Assert.Equal({"Flying"}, H.Names())
             Next
         End Using
     End Sub
 
     <Fact> Public Sub SleepCycles()
-        Using H As New Harness(Setup:=Sub(S) S.Write("TALK Look at your hands.", "Lucid", "Checks", "Hands"))
+        Using H As New Harness(Setup:=Sub(S)
+                                          S.Write("TALK Look at your hands.", "Lucid", "Checks", "Hands")
+                                          Directory.CreateDirectory(Path.Combine(S.Dreamer, "Lucid", "Cycles", Y))
+                                      End Sub)
             H.Run("imgLucid_Click")
             H.Run("imgCycles_Click")
             Dim Rows As ListView = H.Ctl(Of ListView)("lstCycles")
@@ -117,9 +138,12 @@ Public Class LucidTests
                                           S.Write("I swam in a lake." & vbLf & "Lesson: Water means calm.", "Dreams", Y, M, "05  Lake")
                                           S.Write("A hill.", "Dreams", Y, M, "06  Hill")
                                           S.Write("Old. Lesson: Look twice.", "Dreams", "2025", "06", "02  Old")
+                                          S.Write("Notes.", "Dreams", "notes")
                                       End Sub)
+            Assert.Equal({"2025", Y}, H.Names())
             H.Run("imgLucid_Click")
             H.Run("imgLessons_Click")
+            Assert.Equal({"2025", Y}, H.Names())
             Dim Rows As ListView = H.Ctl(Of ListView)("lstCycles")
             Assert.True(Rows.Visible)
             Assert.Equal({"05  Lake Water means calm."}, Rows.Items.Cast(Of ListViewItem)().Select(Function(R) R.Text & " " & R.SubItems(1).Text.TrimEnd()))
@@ -169,6 +193,7 @@ Public Class LucidTests
             H.Answer("Yes")
             H.Run("imgMerlin_Click")
             Assert.True(H.Pump(Function() Heard.LastOrDefault() = "That is all. Sweet dreams.", 90000))
+            Assert.Contains("Let me show you around.", Heard)
             Assert.Equal("Content of Merlin's Dream.", H.Read("Dreams", Y, M, D & "  Merlin's Dream").TrimEnd())
             Assert.Equal("Description of Merlin.", H.Read("Characters", "Merlin").TrimEnd())
             Assert.True(H.Exists("Lucid", "Cycles", Y, M))

@@ -163,7 +163,11 @@ Namespace AxAgentObjects
         Public ReadOnly Property Balloon As AgentObjects.IAgentCtlBalloonEx = New AgentBalloon Implements AgentObjects.IAgentCtlCharacterEx.Balloon
 
         Public Sub Show(Optional ByVal Fast As Object = Nothing) Implements AgentObjects.IAgentCtlCharacterEx.Show
+            ' The window manager gives the keyboard to a window as it is shown; the character takes
+            ' none, so the control that had the focus takes it back.
+            Dim Active As Form = Form.ActiveForm
             Window.Show()
+            If Active IsNot Nothing AndAlso Active.ActiveControl IsNot Nothing Then Active.ActiveControl.Focus()
         End Sub
 
         Public Sub Hide(Optional ByVal Fast As Object = Nothing) Implements AgentObjects.IAgentCtlCharacterEx.Hide

@@ -221,10 +221,7 @@ Partial Public Class formLD
         Initialization = True
         trvDreams.Nodes.Clear()
         trvDreams.BeginUpdate()
-        Dim y As Boolean
         'First, clear the array.
-        Dim cnt As Integer
-        cnt = -1
         J = 0
         Dim nodeCurrYear As Boolean
         ' Clearing stops at the first row with an empty year, so filled rows must stay contiguous
@@ -285,7 +282,6 @@ Partial Public Class formLD
                 ' The year comes from characters 7-10 of CurrDate and the month from characters
                 ' 4-5. Folder names must match that text exactly.
                 If Years(I, 0) = Mid(CurrDate, 7, 4) Then
-                    y = True
                     If Years(I, J) = Mid(CurrDate, 4, 2) Then
                         nodeCurrYear = True
                         trvDreams.Nodes(I).LastNode.BackColor = ScapeCH
@@ -321,7 +317,6 @@ Partial Public Class formLD
 
             ' Each dream file is read as plain text, so only its characters are searched.
             rtfSearch.LoadFile(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & LY & "\" & LM & "\" & Ldata, RichTextBoxStreamType.PlainText)
-            pntFind = 0
             ' Find returns -1 when the marker is absent, and files without a match get no row.
             pntFind = rtfSearch.Find(lLesson)
             If pntFind >= 0 Then

@@ -24,8 +24,6 @@ Partial Public Class formLD
 
 		Dim DisplayAdvise, CurrentMonth, CurrentYear As Boolean
 
-		Dim NodeIndex As Integer = - 1
-
 		J = 0
 		' Clearing stops at the first row with an empty year name. Column 0 holds the year and
 		' columns 1 to 12 hold its months.
@@ -119,8 +117,7 @@ Partial Public Class formLD
 		If CurrentYear <> True And Dir(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4), FileAttribute.Directory) = "" Then MkDir(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4))
 		If CurrentMonth <> True Then
 			If Dir(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4) & "\" & Mid(CurrDate, 4, 2), FileAttribute.Directory) = "" Then MkDir(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4) & "\" & Mid(CurrDate, 4, 2))
-			Dim LTemp As String = Dir_LD & "Languages\" & Lang & "\00  Liquid Dream"
-			FileCopy(LTemp, Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4) & "\" & Mid(CurrDate, 4, 2) & "\00  Liquid Dream")
+			FileCopy(Dir_LD & "Languages\" & Lang & "\00  Liquid Dream", Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Mid(CurrDate, 7, 4) & "\" & Mid(CurrDate, 4, 2) & "\00  Liquid Dream")
 			' The month folder now holds a starter entry, so the repeat scan sets CurrentMonth and
 			' does not come back here. It sets Initialization again, resets the tree and selects the
 			' dream, so this call has nothing left to do.
@@ -154,7 +151,6 @@ Partial Public Class formLD
         trvDreams.Nodes.Clear()
         trvDreams.BeginUpdate()
         Dim DisplayAdvise, CurrentYear As Boolean
-        Dim NodeIndex As Integer = -1
 
         For J = 0 To 10
             CYears(J) = ""

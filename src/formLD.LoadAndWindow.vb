@@ -229,9 +229,8 @@ Partial Public Class formLD
 	Private Sub formLD_MouseMove(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
 
 		' MouseButtons.Left is &H100000, so this gives 1 for left, 2 for right, 4 for middle and 0
-		' for none. Shift does the same for the Shift, Control and Alt keys.
+		' for none.
 		Dim Button As Short = eventArgs.Button \ &H100000
-		Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
 		Dim X As Single = eventArgs.X
 		Dim Y As Single = eventArgs.Y
 		Dim eHotspot As Integer
@@ -356,7 +355,6 @@ Partial Public Class formLD
 	Private Sub formLD_MouseDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
 
 		Dim Button As Short = eventArgs.Button \ &H100000
-		Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
 		Dim X As Single = eventArgs.X
 		Dim Y As Single = eventArgs.Y
 		Dim eHotspot As Integer

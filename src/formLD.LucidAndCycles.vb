@@ -9,7 +9,6 @@ Partial Public Class formLD
 		'TITLE:       Check Boxes Initialization Procedure
 		'DESCRIPTION: Initializes Check Boxes Screen
 		'—————————————————————————
-		Dim s1 As Boolean = True
 		
 		' lnPos2 sits under the active view's button. Clicking the active view again does nothing,
 		' so it neither prompts nor reloads.
@@ -18,7 +17,7 @@ Partial Public Class formLD
 		End If
 		
 		' A bold lblSave font is the unsaved-changes mark that Cycle_Change sets.
-		If lblSave.Font.Bold = s1 Then
+		If lblSave.Font.Bold = True Then
 			
 			      'ASK TO SAVE BEFORE QUITTING:
 			
@@ -67,7 +66,6 @@ Partial Public Class formLD
 		'DESCRIPTION: Loads Incubation Screen
 		'—————————————————————————
 		
-		Dim s1 As Boolean = True
 		
 		' Errors in the rest of this handler, such as a missing bitmap, are skipped and the switch
 		' carries on.
@@ -77,7 +75,7 @@ Partial Public Class formLD
 			Exit Sub
 		End If
 		
-		If lblSave.Font.Bold = s1 Then
+		If lblSave.Font.Bold = True Then
 			
 			      'ASK TO SAVE BEFORE QUITTING:
 			
@@ -121,13 +119,12 @@ Partial Public Class formLD
 		'TITLE:       Cycle Boxes Initialization Procedure
 		'DESCRIPTION: Initializes Cycle Boxes Screen
 		'—————————————————————————
-		Dim s1 As Boolean = True
 		
 		If lnPos2.Left = imgCycles.Left Then
 			Exit Sub
 		End If
 		
-		If lblSave.Font.Bold = s1 Then
+		If lblSave.Font.Bold = True Then
 			
 			      'ASK TO SAVE BEFORE QUITTING:
 			
@@ -176,13 +173,12 @@ Partial Public Class formLD
 		'TITLE:       Meditation Load Procedure
 		'DESCRIPTION: Loads Meditation Screen
 		'—————————————————————————
-		Dim s1 As Boolean = True
 		
 		If lnPos2.Left = imgMeditation.Left Then
 			Exit Sub
 		End If
 		
-		If lblSave.Font.Bold = s1 Then
+		If lblSave.Font.Bold = True Then
 			
 			      'ASK TO SAVE BEFORE QUITTING:
 			

@@ -8,8 +8,6 @@ Partial Public Class formLD
     Inherits System.Windows.Forms.Form
 
     Private Sub imgObjects_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles imgObjects.Click
-        Dim MoveLn As Boolean
-        MoveLn = True
         ' The marker sitting under this button means the section is already open.
         If lnPos.Left = imgObjects.Left Then Exit Sub
         ' From here on errors are skipped silently. A failed save in the compare move leaves the
@@ -283,8 +281,6 @@ Partial Public Class formLD
 
     End Sub
     Private Sub imgLucidity_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles imgLucidity.Click
-        Dim MoveLn As Boolean
-        MoveLn = True
         On Error Resume Next
         ' The Lucid section uses a second marker, lnPos2, so its position is independent of the
         ' main section marker.
@@ -403,13 +399,9 @@ Partial Public Class formLD
 
 
     Private Sub imgAbout_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles imgAbout.Click
-        Dim MoveLn As Boolean
-        MoveLn = True
         If lnPos.Left = imgAbout.Left Then Exit Sub
         On Error Resume Next
-        ' MoveLn is True here, so this is the same unsaved-changes test as in the other section
-        ' handlers.
-        If lblSave.Font.Bold = MoveLn Then
+        If lblSave.Font.Bold = True Then
             AskSave("", 4)
             If MsgAns = "Yes" Then
                 imgSave_Click(eventSender, eventArgs)

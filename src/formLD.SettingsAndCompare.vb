@@ -7,12 +7,10 @@ Partial Public Class formLD
 
 
     Private Sub imgLessons_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgLessons.Click
-        Dim Saved As Boolean = True
         ' lnPos2 sits under the active tab, so clicking the current tab again does nothing.
         If lnPos2.Left = imgLessons.Left Then Exit Sub
-        ' A bold Save label marks unsaved changes. Saved is True, so this asks only when the label
-        ' is bold.
-        If lblSave.Font.Bold = Saved Then
+        ' A bold Save label marks unsaved changes, so this asks only when the label is bold.
+        If lblSave.Font.Bold = True Then
             Call AskSave("", 4)
             If MsgAns = "Yes" Then
                 Call imgSave_Click(sender, e)
@@ -207,11 +205,10 @@ Partial Public Class formLD
     End Sub
 
     Private Sub imgSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgSettings.Click
-        Dim Saved As Boolean = True
         ' Settings uses lnPos, not lnPos2, as its active-tab marker.
         If lnPos.Left = imgSettings.Left Then Exit Sub
         On Error Resume Next
-        If lblSave.Font.Bold = Saved Then
+        If lblSave.Font.Bold = True Then
             Call AskSave("", 4)
             If MsgAns = "Yes" Then
                 Call imgSave_Click(sender, e)
@@ -241,7 +238,6 @@ Partial Public Class formLD
 
     Private Function Compare_Dreams()
         If SelDir = "Dreams" Then
-            Dim I As Integer = 0
             cmbSearch.Items.Clear()
             frmCompare.Visible = True
             imgExitCompare.Visible = True

@@ -4,11 +4,9 @@ Partial Public Class formLD
     Private Sub imgExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgExit.Click
         ' A bold save label is this form's marker for unsaved changes, so the prompt appears only
         ' when something is pending.
-        Dim Saved As Boolean
-        Saved = True
         Dim Shown As Boolean
         'Save Current Changes
-        If lblSave.Font.Bold = Saved Then
+        If lblSave.Font.Bold = True Then
             'Ask to save dream changes
             Call AskSave("", 4)
             If MsgAns = "Yes" Then
@@ -186,8 +184,6 @@ Partial Public Class formLD
         lblNew.ForeColor = ScapeCN
     End Sub
     Private Sub imgNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgNew.Click
-        Dim Saved As Boolean
-        Saved = True
         Dim NDreamer As String
         Dim NFolder, NFile As String
         Dim IExists As Boolean
@@ -196,7 +192,7 @@ Partial Public Class formLD
 
         'Save Current Changes
         If SelDir <> "Cycles" Then
-            If lblSave.Font.Bold = Saved Then
+            If lblSave.Font.Bold = True Then
                 'Ask to save dream changes
                 Call AskSave("", 4)
                 If MsgAns = "Yes" Then

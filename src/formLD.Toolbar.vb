@@ -258,13 +258,12 @@ Partial Public Class formLD
     End Sub
 
     Private Sub imgDreams_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles imgDreams.Click
-        Dim ck As Boolean = True
         ' lnPos sits under the active section's button, so equal Left values mean this section is
         ' already open and nothing is reloaded.
         If Me.lnPos.Left = Me.imgDreams.Left Then Exit Sub
 
         On Error Resume Next
-        If Me.lblSave.Font.Bold = ck Then
+        If Me.lblSave.Font.Bold = True Then
             ' Yes saves, No drops the changes by clearing the bold marker, and Cancel leaves the
             ' current section open.
             AskSave("", 4)
@@ -351,12 +350,11 @@ Partial Public Class formLD
     End Function
 
     Private Sub imgLucid_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles imgLucid.Click
-        Dim Ck As Boolean = True
         If Me.lnPos.Left = Me.imgLucid.Left Then Exit Sub 'clicking on same sets off
 
         ' An open comparison is closed first, before the save prompt and before lnPos moves.
         If SelDir = "Compare" Then imgExitCompare_Click(sender, Ee)
-        If Me.lblSave.Font.Bold = Ck Then
+        If Me.lblSave.Font.Bold = True Then
             AskSave("", 4)
             If MsgAns = "Yes" Then
                 '... saves changes

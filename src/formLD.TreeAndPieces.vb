@@ -245,7 +245,6 @@ Partial Public Class formLD
     ''' as a Characters entry.
     ''' </summary>
     Private Sub imgCharacters_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgCharacters.Click
-        Dim AnsComp As Boolean = True
         ' lnPos sits under the active piece, so clicking the active piece again does nothing.
         If lnPos.Left = imgCharacters.Left Then Exit Sub
         ' From here on, any failed save or image load is skipped and the next statement runs.
@@ -253,7 +252,7 @@ Partial Public Class formLD
         If SelDir = "Compare" Then
             'Save To Character Directory
             For I = 0 To trvCompare.GetNodeCount(False) - 1
-                If trvCompare.Nodes(I).Checked = AnsComp Then
+                If trvCompare.Nodes(I).Checked = True Then
                     rtfSearch.Text = trvCompare.Nodes(I).Text
                     ' The file is named after the node text and also contains only that text.
                     Err.Clear()
@@ -274,7 +273,7 @@ Partial Public Class formLD
         Else
             'Check if our label is bold
             'because we made a change to the text
-            If lblSave.Font.Bold = AnsComp Then
+            If lblSave.Font.Bold = True Then
                 ' Yes saves first and then switches. No drops the unsaved flag and switches.
                 ' Cancel keeps the current category and its edits.
                 AskSave("", 4)
@@ -299,13 +298,12 @@ Partial Public Class formLD
     ''' Same flow as imgCharacters_Click, filing checked compare nodes under Themes.
     ''' </summary>
     Private Sub imgThemes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgThemes.Click
-        Dim AnsComp As Boolean = True
         If lnPos.Left = imgThemes.Left Then Exit Sub
         On Error Resume Next
         If SelDir = "Compare" Then
             'Save To Theme Directory
             For I = 0 To trvCompare.GetNodeCount(False) - 1
-                If trvCompare.Nodes(I).Checked = AnsComp Then
+                If trvCompare.Nodes(I).Checked = True Then
                     rtfSearch.Text = trvCompare.Nodes(I).Text
                     Err.Clear()
                     rtfSearch.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\Themes\" & trvCompare.Nodes(I).Text, System.Windows.Forms.RichTextBoxStreamType.PlainText)
@@ -322,7 +320,7 @@ Partial Public Class formLD
         Else
             'Check if our label is bold
             'because we made a change to the text
-            If lblSave.Font.Bold = AnsComp Then
+            If lblSave.Font.Bold = True Then
                 AskSave("", 4)
                 If MsgAns = "Yes" Then
                     imgSave_Click(sender, e)
@@ -347,13 +345,12 @@ Partial Public Class formLD
     ''' Same flow as imgCharacters_Click, filing checked compare nodes under Anchors.
     ''' </summary>
     Private Sub imgAnchors_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgAnchors.Click
-        Dim AnsComp As Boolean = True
         If lnPos.Left = imgAnchors.Left Then Exit Sub
         On Error Resume Next
         If SelDir = "Compare" Then
             'Save To Anchor Directory
             For I = 0 To trvCompare.GetNodeCount(False) - 1
-                If trvCompare.Nodes(I).Checked = AnsComp Then
+                If trvCompare.Nodes(I).Checked = True Then
                     rtfSearch.Text = trvCompare.Nodes(I).Text
                     Err.Clear()
                     rtfSearch.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\Anchors\" & trvCompare.Nodes(I).Text, System.Windows.Forms.RichTextBoxStreamType.PlainText)
@@ -370,7 +367,7 @@ Partial Public Class formLD
         Else
             'Check if our label is bold
             'because we made a change to the text
-            If lblSave.Font.Bold = AnsComp Then
+            If lblSave.Font.Bold = True Then
                 AskSave("", 4)
                 If MsgAns = "Yes" Then
                     imgSave_Click(sender, e)
@@ -394,13 +391,12 @@ Partial Public Class formLD
     ''' Same flow as imgCharacters_Click, filing checked compare nodes under Locations.
     ''' </summary>
     Private Sub imgLocations_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgLocations.Click
-        Dim AnsComp As Boolean = True
         If lnPos.Left = imgLocations.Left Then Exit Sub
         On Error Resume Next
         If SelDir = "Compare" Then
             'Save To Location Directory
             For I = 0 To trvCompare.GetNodeCount(False) - 1
-                If trvCompare.Nodes(I).Checked = AnsComp Then
+                If trvCompare.Nodes(I).Checked = True Then
                     rtfSearch.Text = trvCompare.Nodes(I).Text
                     Err.Clear()
                     rtfSearch.SaveFile(Dir_LD & "Dreamers\" & LDreamer & "\Locations\" & trvCompare.Nodes(I).Text, System.Windows.Forms.RichTextBoxStreamType.PlainText)
@@ -417,7 +413,7 @@ Partial Public Class formLD
         Else
             'Check if our label is bold
             'because we made a change to the text
-            If lblSave.Font.Bold = AnsComp Then
+            If lblSave.Font.Bold = True Then
                 AskSave("", 4)
                 If MsgAns = "Yes" Then
                     imgSave_Click(sender, e)

@@ -83,9 +83,6 @@ Public Class formSave
     Private Sub lblTitle_MouseMove(ByVal eventSender As Object, _
                                    ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles lblTitle.MouseMove
         Dim Button As Short = eventArgs.Button \ &H100000
-        Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
-        Dim XX As Single = eventArgs.X
-        Dim YY As Single = eventArgs.Y
         Me.Cursor = Cursors.Default
         ' The form is dragged only while the left button is held.
         If Button = 1 Then

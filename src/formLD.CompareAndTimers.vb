@@ -31,7 +31,7 @@ Partial Public Class formLD
             'add word
             If rtfSearch.SelectedText <> Chr(32) And _
                 rtfSearch.SelectedText <> Chr(46) And _
-                rtfSearch.SelectedText <> Chr(Asc("""")) And _
+                rtfSearch.SelectedText <> """" And _
                 rtfSearch.SelectedText <> Chr(44) And _
                 rtfSearch.SelectedText <> Chr(59) And _
                 rtfSearch.SelectedText <> Chr(58) And _

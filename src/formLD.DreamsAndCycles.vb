@@ -46,7 +46,7 @@ Partial Public Class formLD
 		Loop
 
 		For I = 0 To lstSort.Items.Count - 1
-			Years(I, 0) = CStr(lstSort.Items.Item(I))
+			Years(I, 0) = lstSort.Items.Item(I)
 		Next
 
 		J = 0
@@ -59,7 +59,7 @@ Partial Public Class formLD
 				Ldata = Dir$()
 			Loop
 			For I = 0 To lstSort.Items.Count - 1
-				Years(J, I + 1) = CStr(lstSort.Items.Item(I))
+				Years(J, I + 1) = lstSort.Items.Item(I)
 			Next
 			J = J + 1
 		Loop
@@ -166,7 +166,7 @@ Partial Public Class formLD
             Ldata = Dir$()
         Loop
         For I = 0 To lstSort.Items.Count - 1
-            CYears(I) = CStr(lstSort.Items.Item(I))
+            CYears(I) = lstSort.Items.Item(I)
         Next
 
         J = 0

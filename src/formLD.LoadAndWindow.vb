@@ -125,19 +125,19 @@ Partial Public Class formLD
 		Input(1, Ldata)
 		' A negative position is clamped to 0, and the size below is clamped to at least 800 x
 		' 600.
-		If CDbl(Ldata) < 0 Then Ldata = CStr(0)
+		If CDbl(Ldata) < 0 Then Ldata = "0"
 		Me.Left = CInt(Ldata)
 		MeLeft = CInt(Ldata)
 		Input(1, Ldata)
-		If CDbl(Ldata) < 0 Then Ldata = CStr(0)
+		If CDbl(Ldata) < 0 Then Ldata = "0"
 		Me.Top = CInt(Ldata)
 		MeTop = CInt(Ldata)
 		Input(1, Ldata)
-		If CDbl(Ldata) < 800 Then Ldata = CStr(800)
+		If CDbl(Ldata) < 800 Then Ldata = "800"
 		Me.Width =CInt(Ldata)
 		MeWidth = CInt(Ldata)
 		Input(1, Ldata)
-		If CDbl(Ldata) < 600 Then Ldata = CStr(600)
+		If CDbl(Ldata) < 600 Then Ldata = "600"
 		Me.Height = CInt(Ldata)
 		MeHeight = CInt(Ldata)
 		Input(1, Ldata)
@@ -168,7 +168,7 @@ Partial Public Class formLD
 		Input(1, Ldata)
 		CurrObject = Ldata
 		Input(1, Ldata)
-		If CDbl(Ldata) < 40 Then Ldata = CStr(40)
+		If CDbl(Ldata) < 40 Then Ldata = "40"
 		Me.txtOpacity.Text = Ldata
 
         ' Load the RCI values

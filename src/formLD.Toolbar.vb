@@ -223,17 +223,17 @@ Partial Public Class formLD
             ' the list is written back each time.
             FileOpen(1, Me.lstCycles.Tag, OpenMode.Output)
             For I = 0 To lstCycles.Items.Count - 1
-                Write(1, ("D" & Me.lstCycles.Items(I).Text + "")) 'Date
-                Write(1, (Me.lstCycles.Items(I).SubItems(1).Text & "S" & "  " & Me.lstCyclesData.Items(I).SubItems(1).Text + "")) 'S
-                Write(1, (Me.lstCycles.Items(I).SubItems(2).Text & "1N" & "  " & Me.lstCyclesData.Items(I).SubItems(2).Text + "")) '1N
-                Write(1, (Me.lstCycles.Items(I).SubItems(3).Text & "2N" & "  " & Me.lstCyclesData.Items(I).SubItems(3).Text + "")) '2N
-                Write(1, (Me.lstCycles.Items(I).SubItems(4).Text & "3N" & "  " & Me.lstCyclesData.Items(I).SubItems(4).Text + "")) '3N
-                Write(1, (Me.lstCycles.Items(I).SubItems(5).Text & "4N" & "  " & Me.lstCyclesData.Items(I).SubItems(5).Text + "")) '4N
-                Write(1, (Me.lstCycles.Items(I).SubItems(6).Text & "5N" & "  " & Me.lstCyclesData.Items(I).SubItems(6).Text + "")) '5N
-                Write(1, (Me.lstCycles.Items(I).SubItems(7).Text & "6N" & "  " & Me.lstCyclesData.Items(I).SubItems(7).Text + "")) '6N
-                Write(1, (Me.lstCycles.Items(I).SubItems(8).Text & "7N" & "  " & Me.lstCyclesData.Items(I).SubItems(8).Text + "")) '7N
-                Write(1, (Me.lstCycles.Items(I).SubItems(9).Text & "8N" & "  " & Me.lstCyclesData.Items(I).SubItems(9).Text + "")) '8N
-                Write(1, (Me.lstCycles.Items(I).SubItems(10).Text & "W" & "  " & Me.lstCyclesData.Items(I).SubItems(10).Text + "")) 'W
+                Write(1, "D" & Me.lstCycles.Items(I).Text) 'Date
+                Write(1, Me.lstCycles.Items(I).SubItems(1).Text & "S" & "  " & Me.lstCyclesData.Items(I).SubItems(1).Text) 'S
+                Write(1, Me.lstCycles.Items(I).SubItems(2).Text & "1N" & "  " & Me.lstCyclesData.Items(I).SubItems(2).Text) '1N
+                Write(1, Me.lstCycles.Items(I).SubItems(3).Text & "2N" & "  " & Me.lstCyclesData.Items(I).SubItems(3).Text) '2N
+                Write(1, Me.lstCycles.Items(I).SubItems(4).Text & "3N" & "  " & Me.lstCyclesData.Items(I).SubItems(4).Text) '3N
+                Write(1, Me.lstCycles.Items(I).SubItems(5).Text & "4N" & "  " & Me.lstCyclesData.Items(I).SubItems(5).Text) '4N
+                Write(1, Me.lstCycles.Items(I).SubItems(6).Text & "5N" & "  " & Me.lstCyclesData.Items(I).SubItems(6).Text) '5N
+                Write(1, Me.lstCycles.Items(I).SubItems(7).Text & "6N" & "  " & Me.lstCyclesData.Items(I).SubItems(7).Text) '6N
+                Write(1, Me.lstCycles.Items(I).SubItems(8).Text & "7N" & "  " & Me.lstCyclesData.Items(I).SubItems(8).Text) '7N
+                Write(1, Me.lstCycles.Items(I).SubItems(9).Text & "8N" & "  " & Me.lstCyclesData.Items(I).SubItems(9).Text) '8N
+                Write(1, Me.lstCycles.Items(I).SubItems(10).Text & "W" & "  " & Me.lstCyclesData.Items(I).SubItems(10).Text) 'W
             Next I
             FileClose(1)
         ElseIf SelDir = "Dreamers" Then ' <---This settings is specific to dreamers and saves to dream dir of the dreamer not project

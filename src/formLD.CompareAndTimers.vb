@@ -40,9 +40,9 @@ Partial Public Class formLD
                 rtfSearch.SelectedText <> Chr(63) And _
                 rtfSearch.SelectedText <> Chr(47) And _
                 rtfSearch.SelectedText <> Chr(92) And _
-                rtfSearch.SelectedText <> Chr(13) And _
-                rtfSearch.SelectedText <> Chr(10) And _
-                rtfSearch.SelectedText <> Chr(13) & Chr(10) And _
+                rtfSearch.SelectedText <> vbCr And _
+                rtfSearch.SelectedText <> vbLf And _
+                rtfSearch.SelectedText <> vbCrLf And _
                 rtfSearch.SelectedText <> "" Then
                 ' A word ends at any of the separators above, or at the end of the text. Only words
                 ' of at least three characters are kept.
@@ -70,7 +70,7 @@ Partial Public Class formLD
                 SRemove = False
                 ' Only neighbouring nodes are compared, ignoring case. The scan restarts after
                 ' each removal because RemoveAt shifts the later indices.
-                For Xx = 1 To trvCompare.GetNodeCount(0) - 1
+                For Xx = 1 To trvCompare.GetNodeCount(False) - 1
                     If UCase(trvCompare.Nodes(Xx).Text) = UCase(trvCompare.Nodes(Xx - 1).Text) Then
                         SRemove = True
                         trvCompare.Nodes.RemoveAt(Xx)
@@ -82,7 +82,7 @@ Partial Public Class formLD
             ' scores 100. For example, with "forest" and "flying" it is 12, and a dream holding
             ' only "forest" scores 6 / 12 * 100 = 50.
             CPercent = 0
-            For Xx = 0 To trvCompare.GetNodeCount(0) - 1
+            For Xx = 0 To trvCompare.GetNodeCount(False) - 1
                 CPercent += Len(trvCompare.Nodes(Xx).Text)
             Next
             ' With no word kept every dream scores 0, and a total of 1 keeps the division defined.
@@ -109,7 +109,7 @@ Partial Public Class formLD
                     Do While Ldata <> ""
                         rtfSearch.LoadFile((Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Years(I, 0) & "\" & Years(I, J) & "\" & Ldata), RichTextBoxStreamType.PlainText)
                         CResults = 0
-                        For F = 0 To trvCompare.GetNodeCount(0) - 1
+                        For F = 0 To trvCompare.GetNodeCount(False) - 1
                             If rtfSearch.Find(trvCompare.Nodes(F).Text, 0, RichTextBoxFinds.None) >= 0 Then
                                 CResults += Len(trvCompare.Nodes(F).Text)
                                 ' The draw can only happen for the first five words, since the
@@ -173,7 +173,7 @@ Partial Public Class formLD
                         SRemove = False
                         ' Words that match a file name in a category folder are dropped from the
                         ' list.
-                        For J = 0 To trvCompare.GetNodeCount(0) - 1
+                        For J = 0 To trvCompare.GetNodeCount(False) - 1
                             If UCase(Ldata) = UCase(trvCompare.Nodes(J).Text) Then
                                 SRemove = True
                                 trvCompare.Nodes.RemoveAt(J)

@@ -141,8 +141,7 @@ Partial Public Class formLD
 		Me.Height = CInt(Ldata)
 		MeHeight = CInt(Ldata)
 		Input(1, Ldata)
-		' 2 is the numeric value of FormWindowState.Maximized.
-		If CDbl(Ldata) = 2 Then
+		If CDbl(Ldata) = FormWindowState.Maximized Then
 			imgMax_Click(sender, e)
 			imgLogo.Height = Screen.PrimaryScreen.Bounds.Height
 			imgLogo.Width = Screen.PrimaryScreen.Bounds.Width
@@ -228,9 +227,8 @@ Partial Public Class formLD
     'This subroutine set the border cursors of the form, depending of the mouse position.
 	Private Sub formLD_MouseMove(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
 
-		' MouseButtons.Left is &H100000, so this gives 1 for left, 2 for right, 4 for middle and 0
-		' for none.
-		Dim Button As Short = eventArgs.Button \ &H100000
+		' Dividing by MouseButtons.Left gives 1 for left, 2 for right, 4 for middle and 0 for none.
+		Dim Button As Short = eventArgs.Button \ MouseButtons.Left
 		Dim X As Single = eventArgs.X
 		Dim Y As Single = eventArgs.Y
 		Dim eHotspot As Integer
@@ -238,7 +236,7 @@ Partial Public Class formLD
 		If Button = 0 Then
 			eHotspot = FormHotspot(X, Y)
 			Select Case eHotspot
-				Case 1
+				Case eAll
 					Me.Cursor = System.Windows.Forms.Cursors.Default
 				' This range test needs the hotspot values to be contiguous, from eWidth1 up to
 				' eEdgeBottomRight.
@@ -354,7 +352,7 @@ Partial Public Class formLD
     'This subroutine starts resizing the form from its borders.
 	Private Sub formLD_MouseDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
 
-		Dim Button As Short = eventArgs.Button \ &H100000
+		Dim Button As Short = eventArgs.Button \ MouseButtons.Left
 		Dim X As Single = eventArgs.X
 		Dim Y As Single = eventArgs.Y
 		Dim eHotspot As Integer

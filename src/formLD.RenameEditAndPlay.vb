@@ -57,8 +57,8 @@ Partial Public Class formLD
         Dim i As Integer
         Dim Title As String
         Select Case KeyAscii
-            ' Enter (13) commits the rename. Other keys fall through and are typed normally.
-            Case 13
+            ' Enter commits the rename. Other keys fall through and are typed normally.
+            Case Keys.Enter
                 ' If the title is unchanged the editor just closes. Otherwise the save below would
                 ' write to the same path that Kill then deletes, and the entry would be lost.
                 If txtDreamTitle.Text = lblDreamTitle.Text Then

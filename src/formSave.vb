@@ -82,7 +82,7 @@ Public Class formSave
     End Sub
     Private Sub lblTitle_MouseMove(ByVal eventSender As Object, _
                                    ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles lblTitle.MouseMove
-        Dim Button As Short = eventArgs.Button \ &H100000
+        Dim Button As Short = eventArgs.Button \ MouseButtons.Left
         Me.Cursor = Cursors.Default
         ' The form is dragged only while the left button is held.
         If Button = 1 Then

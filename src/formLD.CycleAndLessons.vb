@@ -223,7 +223,7 @@ Partial Public Class formLD
         trvDreams.BeginUpdate()
         'First, clear the array.
         J = 0
-        Dim nodeCurrYear As Boolean
+        Dim CurrentMonth As Boolean
         ' Clearing stops at the first row with an empty year, so filled rows must stay contiguous
         ' from row 0.
         Do While Years(J, 0) <> ""
@@ -283,7 +283,7 @@ Partial Public Class formLD
                 ' 4-5. Folder names must match that text exactly.
                 If Years(I, 0) = Mid(CurrDate, 7, 4) Then
                     If Years(I, J) = Mid(CurrDate, 4, 2) Then
-                        nodeCurrYear = True
+                        CurrentMonth = True
                         trvDreams.Nodes(I).LastNode.BackColor = ScapeCH
                         trvDreams.Nodes(I).LastNode.ForeColor = ScapeCBG
 
@@ -298,7 +298,7 @@ Partial Public Class formLD
         Loop
 
         'If current year and month wasn't found by now, go to last lesson, when there is one.
-        If nodeCurrYear = False And I > 0 And J > 1 Then
+        If CurrentMonth = False And I > 0 And J > 1 Then
             Comprehend_Lessons(Years(I - 1, 0), Years(I - 1, J - 1))
         End If
         trvDreams.EndUpdate()

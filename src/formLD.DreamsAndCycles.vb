@@ -22,7 +22,7 @@ Partial Public Class formLD
 		' Redrawing is suspended until EndUpdate, after all nodes are added.
 		trvDreams.BeginUpdate()
 
-		Dim DisplayAdvise, CurrentMonth, CurrentYear As Boolean
+		Dim CurrentShown, CurrentMonth, CurrentYear As Boolean
 
 		J = 0
 		' Clearing stops at the first row with an empty year name. Column 0 holds the year and
@@ -97,7 +97,7 @@ Partial Public Class formLD
 								rtfDreams.LoadFile(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & Years(I, 0) & "\" & Years(I, J) & "\" & Ldata, RichTextBoxStreamType.PlainText)
 								rtfSave.Text = rtfDreams.Text
 								lblDreamTitle.Text = CurrDream
-								DisplayAdvise = True
+								CurrentShown = True
 							End If
 						End If
 					End If
@@ -125,7 +125,7 @@ Partial Public Class formLD
 			Exit Function
 		End If
 
-		If Not DisplayAdvise Then
+		If Not CurrentShown Then
 			'Switch to the latest month if the computer date is ahead of the last dream date.
 			trvDreams.Nodes(I - 1).LastNode.LastNode.BackColor = ScapeCH
 			trvDreams.Nodes(I - 1).LastNode.LastNode.ForeColor = ScapeCBG
@@ -150,7 +150,7 @@ Partial Public Class formLD
         'Initialize dreams
         trvDreams.Nodes.Clear()
         trvDreams.BeginUpdate()
-        Dim DisplayAdvise, CurrentYear As Boolean
+        Dim CurrentShown, CurrentYear As Boolean
 
         For J = 0 To 10
             CYears(J) = ""
@@ -181,7 +181,7 @@ Partial Public Class formLD
                 If CYears(J) = Mid(CurrDate, 7, 4) Then
                     CurrentYear = True
                     If Ldata = Mid(CurrDate, 4, 2) Then
-                        DisplayAdvise = True
+                        CurrentShown = True
                         trvDreams.Nodes(J).LastNode.EnsureVisible()
                         trvDreams.Nodes(J).LastNode.BackColor = ScapeCH
                         trvDreams.Nodes(J).LastNode.ForeColor = ScapeCBG
@@ -202,7 +202,7 @@ Partial Public Class formLD
 
         ' The year folder may exist and hold no month yet, so it is made only when missing.
         If CurrentYear <> True And Dir(Dir_LD & "Dreamers\" & LDreamer & "\Lucid\Cycles\" & Mid(CurrDate, 7, 4), FileAttribute.Directory) = "" Then MkDir(Dir_LD & "Dreamers\" & LDreamer & "\Lucid\Cycles\" & Mid(CurrDate, 7, 4))
-        If Not DisplayAdvise Then
+        If Not CurrentShown Then
             Dim HFile As Integer = 1
             ' The month is padded to two digits, so "3" becomes "03". That matches the file-name
             ' test above once Initialize_Cycles rescans.

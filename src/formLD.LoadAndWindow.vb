@@ -63,7 +63,7 @@ Partial Public Class formLD
     End Sub
 #End Region
 
-	Private Sub formMain_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+	Private Sub formLD_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
 
         On Error Resume Next
 
@@ -448,7 +448,7 @@ Partial Public Class formLD
     Private Function Initialize_Dir()
         On Error Resume Next
         Dim Term As Integer
-        Dim igrr As Boolean
+        Dim Found As Boolean
 
         cmbSearch.Items.Clear()
         cmbSearch.Text = ""
@@ -459,7 +459,7 @@ Partial Public Class formLD
         trvDreams.Nodes.Clear()
         ' Prevent UI From Being Redrawn.
         trvDreams.BeginUpdate()
-        igrr = False
+        Found = False
         ' A missing category folder is created, so a first visit shows an empty list instead of
         ' failing.
         If Dir$(Dir_LD & "Dreamers\" & LDreamer & "\" & SelDir & "\", vbDirectory) = "" Then MkDir(Dir_LD & "Dreamers\" & LDreamer & "\" & SelDir)
@@ -476,20 +476,20 @@ Partial Public Class formLD
         Term = trvDreams.GetNodeCount(False) - 1
         For I = 0 To Term
             If SelDir = "Characters" And CurrCharacter = trvDreams.Nodes(I).Text Then
-                igrr = True : Exit For
+                Found = True : Exit For
             ElseIf SelDir = "Anchors" And CurrAnchor = trvDreams.Nodes(I).Text Then
-                igrr = True : Exit For
+                Found = True : Exit For
             ElseIf SelDir = "Themes" And CurrTheme = trvDreams.Nodes(I).Text Then
-                igrr = True : Exit For
+                Found = True : Exit For
             ElseIf SelDir = "Locations" And CurrLocation = trvDreams.Nodes(I).Text Then
-                igrr = True : Exit For
+                Found = True : Exit For
             ElseIf SelDir = "Objects" And CurrObject = trvDreams.Nodes(I).Text Then
-                igrr = True : Exit For
+                Found = True : Exit For
             End If
         Next I
 
         ' Focus on the last dream
-        If igrr = True Then
+        If Found = True Then
             lblDreamTitle.Text = trvDreams.Nodes(I).Text
             trvDreams.Nodes(I).BackColor = ScapeCH : trvDreams.Nodes(I).ForeColor = ScapeCBG
         Else

@@ -44,7 +44,7 @@ Partial Public Class formLD
 		' The chosen view's button shows its "b" bitmap from the current dreamscape folder.
 		' Image.FromFile throws when that file does not exist.
 		Default_Images_L()
-		imgChecks.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & dreamscape & "\imgChecksb.bmp")
+		imgChecks.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & DreamScape & "\imgChecksb.bmp")
 		
 		' The checklist view shows the tree with check boxes.
 		trvDreams.CheckBoxes = True
@@ -98,7 +98,7 @@ Partial Public Class formLD
 			End If
 		End If
 		Default_Images_L()
-		imgIncubation.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & dreamscape & "\imgIncubationb.bmp")
+		imgIncubation.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & DreamScape & "\imgIncubationb.bmp")
 		
 		'COMPENSATION TO TRICK MOUSE MOVING EVENTS:
 		
@@ -147,7 +147,7 @@ Partial Public Class formLD
 			End If
 		End If
 		Default_Images_L()
-		imgCycles.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & dreamscape & "\imgCyclesb.bmp")
+		imgCycles.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & DreamScape & "\imgCyclesb.bmp")
 		
 		'COMPENSATION TO TRICK MOUSE MOVING EVENTS:
 		
@@ -201,7 +201,7 @@ Partial Public Class formLD
 			End If
 		End If
 		Default_Images_L()
-		imgMeditation.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & dreamscape & "\imgMeditationb.bmp")
+		imgMeditation.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & DreamScape & "\imgMeditationb.bmp")
 		
 		
 		'COMPENSATION TO TRICK MOUSE MOVING EVENTS:
@@ -288,18 +288,18 @@ Partial Public Class formLD
 	Private Sub imgExitGraph_MouseEnter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles imgExitGraph.MouseEnter
 		' Hover shows the "b" bitmap and leaving restores the "a" bitmap. Each event loads the
 		' file from disk again.
-		imgExitGraph.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & dreamscape & "\imgExitb.bmp")
+		imgExitGraph.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & DreamScape & "\imgExitb.bmp")
 		
 	End Sub
 	Private Sub imgExitGraph_MouseLeave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles imgExitGraph.MouseLeave
-		imgExitGraph.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & dreamscape & "\imgExita.bmp")
+		imgExitGraph.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & DreamScape & "\imgExita.bmp")
 	End Sub
 	
 	Private Sub imgExitCompare_MouseEnter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles imgExitCompare.MouseEnter
-		imgExitCompare.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & dreamscape & "\imgExitb.bmp")
+		imgExitCompare.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & DreamScape & "\imgExitb.bmp")
 	End Sub
 	Private Sub imgExitCompare_MouseLeave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles imgExitCompare.MouseLeave
-		imgExitCompare.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & dreamscape & "\imgExita.bmp")
+		imgExitCompare.Image = System.Drawing.Image.FromFile(Dir_LD & "DreamScapes\" & DreamScape & "\imgExita.bmp")
 	End Sub
 	
 	Private Sub lstCycles_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstCycles.SelectedIndexChanged
@@ -426,106 +426,106 @@ Partial Public Class formLD
 	End Sub
 	
 	Private Sub imgCalculate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imgCalculate.Click
-		Dim y As Integer
-		Dim X As Integer
+		Dim Minutes As Integer
+		Dim Hours As Integer
 		
 		
 		' Reads bedtime as "HH:MM": hours from characters 1-2, minutes from characters 4-5. Val
 		' gives 0 for text that is not a number, so an empty or unreadable bedtime counts from
 		' 00:00.
-		X = CInt(Val(Mid(txtSleep.Text, 1, 2)))
-		y = CInt(Val(Mid(txtSleep.Text, 4, 2)))
+		Hours = CInt(Val(Mid(txtSleep.Text, 1, 2)))
+		Minutes = CInt(Val(Mid(txtSleep.Text, 4, 2)))
 		
 		'REMS:
 		'1:
-		y = y + 30
+		Minutes = Minutes + 30
 		' Each REM step is 90 minutes: 30 minutes are added above and one hour here. For example
 		' 23:45 becomes 24 h 75 min, then 25:15 after the carry, then 01:15 after the wrap.
-		X = X + 1
+		Hours = Hours + 1
 		' One carry is enough only when the parsed minutes start below 60, because adding 30 then
 		' stays under 90.
-		If y >= 60 Then
-			X = X + 1
-			y = y - 60
+		If Minutes >= 60 Then
+			Hours = Hours + 1
+			Minutes = Minutes - 60
 		End If
 		' Hours can reach at most 25 here (23 + 1 + 1 carry), so a single subtraction wraps past
 		' midnight.
-		If X > 23 Then X = X - 24
+		If Hours > 23 Then Hours = Hours - 24
 		' Each of these assignments raises TextChanged, so the calculation writes the new times
 		' into the selected row and marks the record unsaved.
-		txtREM1.Text = Format(X, "0#") & ":" & Format(y, "0#")
+		txtREM1.Text = Format(Hours, "0#") & ":" & Format(Minutes, "0#")
 		'2:
-		y = y + 30
-		X = X + 1
-		If y >= 60 Then
-			X = X + 1
-			y = y - 60
+		Minutes = Minutes + 30
+		Hours = Hours + 1
+		If Minutes >= 60 Then
+			Hours = Hours + 1
+			Minutes = Minutes - 60
 		End If
-		If X > 23 Then X = X - 24
-		txtREM2.Text = Format(X, "0#") & ":" & Format(y, "0#")
+		If Hours > 23 Then Hours = Hours - 24
+		txtREM2.Text = Format(Hours, "0#") & ":" & Format(Minutes, "0#")
 		'3:
-		y = y + 30
-		X = X + 1
-		If y >= 60 Then
-			X = X + 1
-			y = y - 60
+		Minutes = Minutes + 30
+		Hours = Hours + 1
+		If Minutes >= 60 Then
+			Hours = Hours + 1
+			Minutes = Minutes - 60
 		End If
-		If X > 23 Then X = X - 24
-		txtREM3.Text = Format(X, "0#") & ":" & Format(y, "0#")
+		If Hours > 23 Then Hours = Hours - 24
+		txtREM3.Text = Format(Hours, "0#") & ":" & Format(Minutes, "0#")
 		'4:
-		y = y + 30
-		X = X + 1
-		If y >= 60 Then
-			X = X + 1
-			y = y - 60
+		Minutes = Minutes + 30
+		Hours = Hours + 1
+		If Minutes >= 60 Then
+			Hours = Hours + 1
+			Minutes = Minutes - 60
 		End If
-		If X > 23 Then X = X - 24
-		txtREM4.Text = Format(X, "0#") & ":" & Format(y, "0#")
+		If Hours > 23 Then Hours = Hours - 24
+		txtREM4.Text = Format(Hours, "0#") & ":" & Format(Minutes, "0#")
 		'5:
-		y = y + 30
-		X = X + 1
-		If y >= 60 Then
-			X = X + 1
-			y = y - 60
+		Minutes = Minutes + 30
+		Hours = Hours + 1
+		If Minutes >= 60 Then
+			Hours = Hours + 1
+			Minutes = Minutes - 60
 		End If
-		If X > 23 Then X = X - 24
-		txtREM5.Text = Format(X, "0#") & ":" & Format(y, "0#")
+		If Hours > 23 Then Hours = Hours - 24
+		txtREM5.Text = Format(Hours, "0#") & ":" & Format(Minutes, "0#")
 		'6:
-		y = y + 30
-		X = X + 1
-		If y >= 60 Then
-			X = X + 1
-			y = y - 60
+		Minutes = Minutes + 30
+		Hours = Hours + 1
+		If Minutes >= 60 Then
+			Hours = Hours + 1
+			Minutes = Minutes - 60
 		End If
-		If X > 23 Then X = X - 24
-		txtREM6.Text = Format(X, "0#") & ":" & Format(y, "0#")
+		If Hours > 23 Then Hours = Hours - 24
+		txtREM6.Text = Format(Hours, "0#") & ":" & Format(Minutes, "0#")
 		'7:
-		y = y + 30
-		X = X + 1
-		If y >= 60 Then
-			X = X + 1
-			y = y - 60
+		Minutes = Minutes + 30
+		Hours = Hours + 1
+		If Minutes >= 60 Then
+			Hours = Hours + 1
+			Minutes = Minutes - 60
 		End If
-		If X > 23 Then X = X - 24
-		txtREM7.Text = Format(X, "0#") & ":" & Format(y, "0#")
+		If Hours > 23 Then Hours = Hours - 24
+		txtREM7.Text = Format(Hours, "0#") & ":" & Format(Minutes, "0#")
 		'8:
-		y = y + 30
-		X = X + 1
-		If y >= 60 Then
-			X = X + 1
-			y = y - 60
+		Minutes = Minutes + 30
+		Hours = Hours + 1
+		If Minutes >= 60 Then
+			Hours = Hours + 1
+			Minutes = Minutes - 60
 		End If
-		If X > 23 Then X = X - 24
-		txtREM8.Text = Format(X, "0#") & ":" & Format(y, "0#")
+		If Hours > 23 Then Hours = Hours - 24
+		txtREM8.Text = Format(Hours, "0#") & ":" & Format(Minutes, "0#")
 		
 		'Wake
-		y = y + 20
-		If y >= 60 Then
-			X = X + 1
-			y = y - 60
+		Minutes = Minutes + 20
+		If Minutes >= 60 Then
+			Hours = Hours + 1
+			Minutes = Minutes - 60
 		End If
-		If X > 23 Then X = X - 24
-		txtWake.Text = Format(X, "0#") & ":" & Format(y, "0#")
+		If Hours > 23 Then Hours = Hours - 24
+		txtWake.Text = Format(Hours, "0#") & ":" & Format(Minutes, "0#")
 	End Sub
 	
 	Private Sub txtDay_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDay.TextChanged

@@ -439,7 +439,7 @@ Partial Public Class formLD
         End If
     End Sub
 
-    Private Sub Chart_ChartSelected(ByVal sender As Object, ByVal e As AxMSChart20Lib._DMSChartEvents_ChartSelectedEvent) Handles Graph.ChartSelected
+    Private Sub Graph_ChartSelected(ByVal sender As Object, ByVal e As AxMSChart20Lib._DMSChartEvents_ChartSelectedEvent) Handles Graph.ChartSelected
 
     End Sub
 

@@ -93,7 +93,7 @@ Partial Public Class formLD
         Me.lblLucidity.ForeColor = ScapeCH
     End Sub
 
-    Private Sub imglucidity_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles imgLucidity.MouseLeave
+    Private Sub imgLucidity_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles imgLucidity.MouseLeave
         Me.lblLucidity.ForeColor = ScapeCN
     End Sub
 

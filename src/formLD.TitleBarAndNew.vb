@@ -118,7 +118,7 @@ Partial Public Class formLD
         tmrMerlin.Enabled = True
     End Function
     ''' <summary>
-    ''' CurrDayCycle 69 means no day row is selected; row 272 of the new-cycle code sets it.
+    ''' CurrDayCycle 69 means no row of the month's cycle is today's; the cycle handlers set it to today's row.
     ''' </summary>
     Private Sub tmrLD_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrLD.Tick
 

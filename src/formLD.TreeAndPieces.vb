@@ -51,7 +51,7 @@ Partial Public Class formLD
                 CurrDate = "01" & "/" & trvDreams.SelectedNode.Parent.Text & "/" & trvDreams.SelectedNode.Parent.Parent.Text
                 CurrDream = trvDreams.SelectedNode.Text
                 lblDreamTitle.Text = CurrDream
-            ElseIf Len(trvDreams.SelectedNode.Text) <> 4 AndAlso Len(trvDreams.SelectedNode.Text) = 2 Then
+            ElseIf Len(trvDreams.SelectedNode.Text) = 2 Then
                 trvDreams.SelectedNode.Expand()
                 rtfDreams.LoadFile(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & trvDreams.SelectedNode.Parent.Text & "\" & trvDreams.SelectedNode.Text & "\" & trvDreams.SelectedNode.Nodes.Item(trvDreams.SelectedNode.LastNode().Index).Text, System.Windows.Forms.RichTextBoxStreamType.PlainText)
                 rtfSave.Text = rtfDreams.Text

@@ -1,6 +1,6 @@
 Imports Liquid_Dream_II
 
-''' <summary>One test a job of the program (see shared/jobs.md), run through formLD.</summary>
+''' <summary>One test for each use of the program, run through formLD.</summary>
 Public Class JobTests
 
     Private ReadOnly Y As String = Format(Now, "yyyy"), M As String = Format(Now, "MM"), D As String = Format(Now, "dd")

@@ -1,6 +1,6 @@
 Imports Liquid_Dream_II
 
-''' <summary>One test a job of the Lucid menu and the agent (see shared/jobs.md), run through formLD.</summary>
+''' <summary>One test for each use of the Lucid menu and the agent, run through formLD.</summary>
 Public Class LucidTests
     Private ReadOnly Y As String = Format(Now, "yyyy"), M As String = Format(Now, "MM"), D As String = Format(Now, "dd")
 

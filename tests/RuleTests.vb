@@ -1,6 +1,6 @@
 Imports Liquid_Dream_II
 
-''' <summary>Rules and branches that the jobs rest on: the save prompt, the cycle rows, the reality checks, a rename to a taken name.</summary>
+''' <summary>Rules and branches that those uses rest on: the save prompt, the cycle rows, the reality checks, a rename to a taken name.</summary>
 Public Class RuleTests
 
     <Fact> Public Sub PromptAnswerDecidesTheLucidSwitches()

@@ -150,7 +150,7 @@ Public Class Harness
     ''' <summary>The agent stand-in's balloon text and animation.</summary>
     Public ReadOnly Property Said As String
         Get
-            Return CType(GetGlobal("Merlin"), Object).Text
+            Return GetGlobal("Merlin").Text
         End Get
     End Property
 
@@ -163,7 +163,7 @@ Public Class Harness
 
     Public ReadOnly Property Playing As String
         Get
-            Return CType(GetGlobal("Merlin"), Object).Animation
+            Return GetGlobal("Merlin").Animation
         End Get
     End Property
 

@@ -272,7 +272,7 @@ Partial Public Class formLD
         ' Adding the form's Left and Top turns form coordinates into screen coordinates. The
         ' assistant is placed 20 pixels left of the house.
         Merlin.MoveTo(Left + imgMerlinHouse.Left - 20, Top + imgMerlinHouse.Top, 0)
-        Merlin.Show(0)
+        Merlin.Show(False)
         rtfDreams.Focus()
     End Sub
     

@@ -348,8 +348,7 @@ Partial Public Class formLD
             tmrMerlin.Enabled = True
         Else
             If Merlin.Visible = False Then
-                ' 0 passes False as the Fast argument, so the showing animation plays.
-                Merlin.Show(0)
+                Merlin.Show(False)
             End If
             ' Queued speech is cleared before new text is loaded so the two do not overlap.
             Merlin.StopAll()

@@ -329,21 +329,21 @@ Partial Public Class formLD
         If Initialization Then Exit Sub
         ' These indices must follow the order of the items in cmbGraph.
         Select Case cmbGraph.SelectedIndex
-            Case Is = 0
+            Case 0
                 Graph.chartType = MSChart20Lib.VtChChartType.VtChChartType2dBar
-            Case Is = 1
+            Case 1
                 Graph.chartType = MSChart20Lib.VtChChartType.VtChChartType2dLine
-            Case Is = 2
+            Case 2
                 Graph.chartType = MSChart20Lib.VtChChartType.VtChChartType2dArea
-            Case Is = 3
+            Case 3
                 Graph.chartType = MSChart20Lib.VtChChartType.VtChChartType2dStep
-            Case Is = 4
+            Case 4
                 Graph.chartType = MSChart20Lib.VtChChartType.VtChChartType3dBar
-            Case Is = 5
+            Case 5
                 Graph.chartType = MSChart20Lib.VtChChartType.VtChChartType3dLine
-            Case Is = 6
+            Case 6
                 Graph.chartType = MSChart20Lib.VtChChartType.VtChChartType3dArea
-            Case Is = 7
+            Case 7
                 Graph.chartType = MSChart20Lib.VtChChartType.VtChChartType3dStep
 
         End Select

@@ -14,7 +14,7 @@ Partial Public Class formLD
         ' node in the tree.
         On Error Resume Next
         If SelDir = "Compare" Then
-            For I = 0 To trvCompare.GetNodeCount(False) - 1 Step 1
+            For I = 0 To trvCompare.GetNodeCount(False) - 1
                 If trvCompare.Nodes.Item(I).Checked = True Then
                     rtfSearch.Text = trvCompare.Nodes.Item(I).Text
                     ' The checked node's text becomes both the file name and the file content in

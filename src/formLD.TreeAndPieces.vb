@@ -53,9 +53,9 @@ Partial Public Class formLD
                 lblDreamTitle.Text = CurrDream
             ElseIf Len(trvDreams.SelectedNode.Text) = 2 Then
                 trvDreams.SelectedNode.Expand()
-                rtfDreams.LoadFile(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & trvDreams.SelectedNode.Parent.Text & "\" & trvDreams.SelectedNode.Text & "\" & trvDreams.SelectedNode.Nodes.Item(trvDreams.SelectedNode.LastNode().Index).Text, System.Windows.Forms.RichTextBoxStreamType.PlainText)
+                rtfDreams.LoadFile(Dir_LD & "Dreamers\" & LDreamer & "\Dreams\" & trvDreams.SelectedNode.Parent.Text & "\" & trvDreams.SelectedNode.Text & "\" & trvDreams.SelectedNode.LastNode.Text, System.Windows.Forms.RichTextBoxStreamType.PlainText)
                 rtfSave.Text = rtfDreams.Text
-                CurrDream = trvDreams.SelectedNode.Nodes.Item(trvDreams.SelectedNode.LastNode().Index).Text
+                CurrDream = trvDreams.SelectedNode.LastNode.Text
                 lblDreamTitle.Text = CurrDream
                 CurrDate = "01" & "/" & trvDreams.SelectedNode.Text & "/" & trvDreams.SelectedNode.Parent.Text
                 trvDreams.SelectedNode.LastNode().BackColor = ScapeCH
